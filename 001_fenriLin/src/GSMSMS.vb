@@ -1929,6 +1929,14 @@ Terminate:
 
                 mvarErrorDescription = StringTable.At(1635105189)
 
+            Case 2005
+
+                mvarErrorDescription = "The phonebook memory could not be selected."
+
+            Case 2006
+
+                mvarErrorDescription = "The phonebook could not be read."
+
             Case 3001
 
                 mvarErrorDescription = StringTable.At(1635105267)
