@@ -2718,7 +2718,7 @@ Terminate:
 
         End If
 
-        sub_WapPushEncode(Destination, Message, mth_SMSC, URL, mvarWapPushCreatedOn, mvarWapPushExpiryTime, DelReport, ValidityPeriodValue, mvarWapPushAction)
+        sub_WapPushEncode(Destination, Message, mvarSMSC, URL, mvarWapPushCreatedOn, mvarWapPushExpiryTime, DelReport, ValidityPeriodValue, mvarWapPushAction)
 
         WapPushEncode = True
 
