@@ -1209,10 +1209,11 @@ Partial Public Class GSMSMS
 
     ''' <summary>
     ''' Encodes MessageText for the current CharEncoding (7, 8 or 16), builds one PDU or one per
-    ''' part, and sends them. Results are reported only through ErrorNo and ErrorDescription. Any
-    ''' other CharEncoding matches no case, so the text is not encoded and no coding scheme is set.
+    ''' part, and sends them. Returns the message reference of the last part sent, or an empty
+    ''' string when sending fails; ErrorNo and ErrorDescription tell why. Any other CharEncoding
+    ''' matches no case, so the text is not encoded and no coding scheme is set.
     ''' </summary>
-    Public Sub SendMessage(ByVal MessageText As String, ByVal DestinationNo As String, ByVal DelReport As Boolean, ByVal Alert As Boolean)
+    Public Function SendMessage(ByVal MessageText As String, ByVal DestinationNo As String, ByVal DelReport As Boolean, ByVal Alert As Boolean) As String
 
         Dim IsMultiPart As Boolean
 
@@ -1374,9 +1375,9 @@ Partial Public Class GSMSMS
         End If
 
         ' sub_SendPDU sends whatever mPDUCommands holds when it runs.
-        Call sub_SendPDU()
+        Return sub_SendPDU()
 
-    End Sub
+    End Function
 
     ''' <summary>
     ''' Opens the COM port
@@ -1954,15 +1955,18 @@ Terminate:
     ''' <summary>
     ''' Sends every PDU in mPDUCommands in order. The first send after opening issues the setup
     ''' command once, and later sends first wait SMSInterval seconds. For each part: length command,
-    ''' wait for the '&gt;' prompt, PDU plus Ctrl-Z, then wait for the final reply.
+    ''' wait for the '&gt;' prompt, PDU plus Ctrl-Z, then wait for the final reply. Returns the
+    ''' message reference of the last part, or an empty string on failure.
     ''' </summary>
-    Private Sub sub_SendPDU()
+    Private Function sub_SendPDU() As String
 
         Dim intRetry As Integer
 
         Dim intT As Integer
 
         Dim RecvAnswer As String = String.Empty
+
+        sub_SendPDU = String.Empty
 
         sub_ClearError()
 
@@ -1972,7 +1976,7 @@ Terminate:
 
         If Not OpenCOMPort() Then
 
-            Exit Sub
+            Exit Function
 
         End If
 
@@ -1990,7 +1994,7 @@ Terminate:
 
                 End If
 
-                Exit Sub
+                Exit Function
 
             End If
 
@@ -2022,7 +2026,7 @@ Terminate:
 
                     sub_SetError(3)
 
-                    Exit Sub
+                    Exit Function
 
                 End If
 
@@ -2037,7 +2041,7 @@ Terminate:
 
                         sub_SetError(1)
 
-                        Exit Sub
+                        Exit Function
 
                     End If
 
@@ -2059,7 +2063,7 @@ Terminate:
 
                     sub_SetError(8)
 
-                    Exit Sub
+                    Exit Function
 
                 End If
 
@@ -2079,7 +2083,7 @@ Terminate:
 
                         sub_SetError(3)
 
-                        Exit Sub
+                        Exit Function
 
                     End If
 
@@ -2091,7 +2095,7 @@ Terminate:
 
                         sub_SetError(3)
 
-                        Exit Sub
+                        Exit Function
 
                     End If
 
@@ -2107,7 +2111,7 @@ Terminate:
 
                         sub_SetError(1)
 
-                        Exit Sub
+                        Exit Function
 
                     End If
 
@@ -2140,7 +2144,7 @@ Terminate:
 
                     sub_CmgsRespErrTranslation(RecvAnswer)
 
-                    Exit Sub
+                    Exit Function
 
                 End If
 
@@ -2155,7 +2159,26 @@ Terminate:
 
         Next
 
-    End Sub
+        sub_SendPDU = fMessageReference(RecvAnswer)
+
+    End Function
+
+    ''' <summary>
+    ''' The message reference is the number after the colon in the modem's reply to a sent part.
+    ''' </summary>
+    Private Function fMessageReference(ByVal RecvAnswer As String) As String
+
+        Dim intStart As Integer = RecvAnswer.IndexOf(":"c) + 1 + 1
+
+        If intStart = 1 Then
+
+            Return String.Empty
+
+        End If
+
+        Return CStr(Val(Mid(RecvAnswer, intStart)))
+
+    End Function
 
     Private Sub sub_CmgsRespErrTranslation(ByVal RecvAnswer As String)
 
@@ -2742,9 +2765,10 @@ Terminate:
 
     ''' <summary>
     ''' Sends the WapPushCommand built by WapPushEncode with the same setup, prompt, retry and error
-    ''' handling as sub_SendPDU. WapPushCharEncodedLen plays the part of mSMSCLen.
+    ''' handling as sub_SendPDU. WapPushCharEncodedLen plays the part of mSMSCLen. Returns the
+    ''' message reference, or an empty string on failure.
     ''' </summary>
-    Public Sub WapPushSend()
+    Public Function WapPushSend() As String
 
         Dim intRetry As Integer
 
@@ -2752,13 +2776,15 @@ Terminate:
 
         Dim RecvAnswer As String = String.Empty
 
+        WapPushSend = String.Empty
+
         sub_ClearError()
 
         Dim strCommand As String
 
         If Not OpenCOMPort() Then
 
-            Exit Sub
+            Exit Function
 
         End If
 
@@ -2776,7 +2802,7 @@ Terminate:
 
                 End If
 
-                Exit Sub
+                Exit Function
 
             End If
 
@@ -2802,7 +2828,7 @@ Terminate:
 
                 sub_SetError(3)
 
-                Exit Sub
+                Exit Function
 
             End If
 
@@ -2816,7 +2842,7 @@ Terminate:
 
                     sub_SetError(1)
 
-                    Exit Sub
+                    Exit Function
 
                 End If
 
@@ -2838,7 +2864,7 @@ Terminate:
 
                 sub_SetError(8)
 
-                Exit Sub
+                Exit Function
 
             End If
 
@@ -2856,7 +2882,7 @@ Terminate:
 
                     sub_SetError(3)
 
-                    Exit Sub
+                    Exit Function
 
                 End If
 
@@ -2866,7 +2892,7 @@ Terminate:
 
                     sub_SetError(3)
 
-                    Exit Sub
+                    Exit Function
 
                 End If
 
@@ -2880,7 +2906,7 @@ Terminate:
 
                     sub_SetError(1)
 
-                    Exit Sub
+                    Exit Function
 
                 End If
 
@@ -2910,13 +2936,15 @@ Terminate:
 
                 sub_CmgsRespErrTranslation(RecvAnswer)
 
-                Exit Sub
+                Exit Function
 
             End If
 
         Loop
 
-    End Sub
+        WapPushSend = fMessageReference(RecvAnswer)
+
+    End Function
 
     ''' <summary>
     ''' Builds SMS-SUBMIT PDUs in hex into mPDUCommands: one for a single message, one per part when
