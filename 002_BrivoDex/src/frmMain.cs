@@ -1616,9 +1616,8 @@ namespace BrivoDex
 		private void btnUSSD_Click(object sender, EventArgs e)
 		{
 			string sUSSD = txtUSSD.Text;
-			// The two zero arguments are passed unchanged to the library. The reply string is
-			// shown as returned.
-			MessageBox.Show(objSMS.USSD(sUSSD, 0, 0), "LC SMS CS DEMO", MessageBoxButtons.OK, MessageBoxIcon.Asterisk);
+			// The reply string is shown as returned.
+			MessageBox.Show(objSMS.USSD(sUSSD), "LC SMS CS DEMO", MessageBoxButtons.OK, MessageBoxIcon.Asterisk);
 		}
 
 		private void chkLog_CheckedChanged(object sender, EventArgs e)

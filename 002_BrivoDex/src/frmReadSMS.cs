@@ -137,7 +137,7 @@ namespace BrivoDex
             for (int i = 1; i <= frmMain.objSMS.InboxCount; i++)
             {
                lvInbox.Items.Add(i.ToString());
-               lvInbox.Items[i - 1].SubItems.Add(frmMain.objSMS.get_InboxMessage(i));
+               lvInbox.Items[i - 1].SubItems.Add(frmMain.objSMS[i]);
                lvInbox.Items[i - 1].SubItems.Add(frmMain.objSMS.get_InboxPhone(i));
                lvInbox.Items[i - 1].SubItems.Add(frmMain.objSMS.get_InboxTime(i));
                lvInbox.Items[i - 1].SubItems.Add(frmMain.objSMS.get_InboxSMSC(i));
