@@ -1126,9 +1126,8 @@ namespace BrivoDex
 			//Populate the ports list
 			cboPort.Items.Add("Select Port");
 			string[] sPorts = objSMS.GetAvailableCOMPorts();
-			// Starts at 1, so element 0 of the returned port array is never added to the list.
-			// Combo index 0 is already taken by the "Select Port" placeholder.
-			for (iPos = 1; iPos <= sPorts.Length - 1; iPos++)
+			// Every returned port follows the "Select Port" placeholder at combo index 0.
+			for (iPos = 0; iPos <= sPorts.Length - 1; iPos++)
 			{
 				cboPort.Items.Add(sPorts[iPos]);
 			}
