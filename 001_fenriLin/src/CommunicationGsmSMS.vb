@@ -1,5 +1,3 @@
-Imports System.IO.Ports
-
 ''' <summary>
 ''' The serial port that GSMSMS talks to the modem through.
 ''' </summary>
