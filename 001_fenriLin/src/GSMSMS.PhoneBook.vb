@@ -72,14 +72,7 @@ Partial Public Class GSMSMS
         ' The memory status reply carries the memory, the entries used and the entries it holds.
         RecvAnswer = RecvCmd("AT+CPBS?")
 
-        If RecvAnswer = String.Empty Then
-
-            sub_SetError(2006)
-
-            Return False
-
-        End If
-
+        ' An empty reply, a timeout or an error, holds no status line either.
         intStart = RecvAnswer.IndexOf("+CPBS:")
 
         If intStart < 0 Then
