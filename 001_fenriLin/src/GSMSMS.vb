@@ -141,6 +141,7 @@ Partial Public Class GSMSMS
         mvarInboxConcatenate = False
         mvarLog = False
         mvarLogPath = StringTable.At(1635105792)
+        ReDim strInboxHeader(0), strInboxIndex(0), strInboxMessage(0), strInboxSMSC(0), strInboxPhone(0), strInboxTime(0), strInboxPart(0)
 
     End Sub
 
@@ -1089,8 +1090,7 @@ Partial Public Class GSMSMS
 
         Get
 
-            ' Slot 0 is unused, so the upper bound is the message count. Before any ReadInbox the
-            ' array is Nothing and this throws.
+            ' Slot 0 is unused, so the upper bound is the message count.
             Return strInboxMessage.GetUpperBound(0)
 
         End Get

@@ -82,6 +82,19 @@ Public Class GSMSMSTests
     End Sub
 
     <Fact>
+    Public Sub NewLibraryHasEmptyInboxAndClearFailsWithoutPort()
+
+        Dim objSMS As New GSMSMS()
+
+        Assert.Equal(0, objSMS.InboxCount)
+
+        Assert.False(objSMS.InboxClear())
+
+        Assert.Equal(2, objSMS.ErrorNo)
+
+    End Sub
+
+    <Fact>
     Public Sub PhoneBookMemoryAndReadFailWithoutPort()
 
         Dim objSMS As New GSMSMS()
