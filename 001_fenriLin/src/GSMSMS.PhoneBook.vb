@@ -41,7 +41,8 @@ Partial Public Class GSMSMS
 
     ''' <summary>
     ''' Reads every entry of the selected phonebook memory. The arrays are 1-based like the inbox:
-    ''' slot 0 stays empty. Trial and standard levels keep at most ten entries, as ReadInbox does.
+    ''' slot 0 stays empty. Trial and standard levels keep at most ten entries, as ReadInbox does,
+    ''' and the first four characters of each number.
     ''' </summary>
     Public Function ReadPhoneBook() As Boolean
 
@@ -56,6 +57,8 @@ Partial Public Class GSMSMS
         Dim intCount As Integer = 0
 
         Dim intStart As Integer
+
+        Dim i As Integer
 
         sub_SetError(0)
 
@@ -130,11 +133,22 @@ Partial Public Class GSMSMS
 
         Next
 
-        If mvarLicenseType <= LicenseLevel.licStandard And intCount > 10 Then
+        ' The trial note in the Read Phone Book dialog: ten entries, four characters of each number.
+        If mvarLicenseType <= LicenseLevel.licStandard Then
 
-            ReDim Preserve strPhoneBookName(10)
+            If intCount > 10 Then
 
-            ReDim Preserve strPhoneBookPhone(10)
+                ReDim Preserve strPhoneBookName(10)
+
+                ReDim Preserve strPhoneBookPhone(10)
+
+            End If
+
+            For i = 1 To strPhoneBookPhone.GetUpperBound(0)
+
+                strPhoneBookPhone(i) = Left(strPhoneBookPhone(i), 4)
+
+            Next
 
         End If
 
