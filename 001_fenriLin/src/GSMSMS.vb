@@ -416,9 +416,10 @@ Partial Public Class GSMSMS
         End Get
         Set(ByVal value As Integer)
 
-            If value < 1 Or value > 60 Then
+            ' 0 is allowed: it is the default, no wait between messages.
+            If value < 0 Or value > 60 Then
 
-                mvarSMSInterval = 10
+                value = 10
 
             End If
 
@@ -439,7 +440,7 @@ Partial Public Class GSMSMS
 
             If value < 1 Or value > 60 Then
 
-                mvarTimeout = 10
+                value = 10
 
             End If
 
@@ -465,7 +466,7 @@ Partial Public Class GSMSMS
 
             If value < 0 Or value > 5 Then
 
-                mvarSMSRetry = 1
+                value = 1
 
             End If
 

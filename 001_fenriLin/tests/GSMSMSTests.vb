@@ -67,6 +67,29 @@ Public Class GSMSMSTests
     End Sub
 
     <Fact>
+    Public Sub SettingsOutsideTheirRangesFallBack()
+
+        Dim objSMS As New GSMSMS()
+
+        objSMS.SMSInterval = 0
+
+        Assert.Equal(0, objSMS.SMSInterval)
+
+        objSMS.SMSInterval = -5
+
+        Assert.Equal(10, objSMS.SMSInterval)
+
+        objSMS.Timeout = 0
+
+        Assert.Equal(10, objSMS.Timeout)
+
+        objSMS.SMSRetry = 9
+
+        Assert.Equal(1, objSMS.SMSRetry)
+
+    End Sub
+
+    <Fact>
     Public Sub ReadInboxRejectsUnknownTypeBeforeThePortAndFailsWithoutPort()
 
         Dim objSMS As New GSMSMS()
