@@ -1319,7 +1319,7 @@ Partial Public Class GSMSMS
 
                             Case 27101
 
-                                ' ¤
+                                ' €
 
                                 MessageText = MessageText.Replace(b, Chr(255) & "e")
 
@@ -3582,9 +3582,13 @@ L0:
 
                 rturnChar = 2764
 
-            Case 164
+            Case 8364
 
                 rturnChar = 27101
+
+            Case 161
+
+                rturnChar = 64
 
             Case 198
 
@@ -4406,17 +4410,29 @@ L0:
 
                 Loc_intTmpValue = 199
 
-            Case 10, 28
+            Case 10
 
                 Loc_intTmpValue = 10
 
-            Case 11, 29
+            Case 11
 
                 Loc_intTmpValue = 216
 
-            Case 12, 30
+            Case 12
 
                 Loc_intTmpValue = 248
+
+            Case 28
+
+                Loc_intTmpValue = 198
+
+            Case 29
+
+                Loc_intTmpValue = 230
+
+            Case 30
+
+                Loc_intTmpValue = 223
 
             Case 13
 
@@ -4512,11 +4528,15 @@ L0:
 
             Case 27101
 
-                Loc_intTmpValue = 164
+                Loc_intTmpValue = 8364
 
             Case 31
 
                 Loc_intTmpValue = 201
+
+            Case 64
+
+                Loc_intTmpValue = 161
 
             Case 32 To 35, 37 To 90, 97 To 122
 

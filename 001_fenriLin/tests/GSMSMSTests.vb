@@ -89,6 +89,32 @@ Public Class GSMSMSTests
 
     End Sub
 
+    ' The GSM 7-bit alphabet is private to the library, so its two tables are reached directly.
+    <Fact>
+    Public Sub GsmAlphabetMapsEachCharacterToItsOwnCodeBothWays()
+
+        Dim objSMS As New GSMSMS()
+
+        Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+
+        Dim Encode As Reflection.MethodInfo = GetType(GSMSMS).GetMethod("fGSMEncode", Flags)
+
+        Dim Decode As Reflection.MethodInfo = GetType(GSMSMS).GetMethod("fHexToOctetCharacter", Flags)
+
+        ' Æ, æ and ß; the currency sign; the inverted exclamation mark, which also follows the
+        ' escape for '|'; and the euro sign as the escape pair 27 101.
+        Dim Pairs As New Dictionary(Of String, Integer) From {{ChrW(198), 28}, {ChrW(230), 29}, {ChrW(223), 30}, {ChrW(164), 36}, {ChrW(161), 64}, {ChrW(8364), 27101}}
+
+        For Each Pair As KeyValuePair(Of String, Integer) In Pairs
+
+            Assert.Equal(Pair.Value, Encode.Invoke(objSMS, New Object() {Pair.Key}))
+
+            Assert.Equal(Pair.Key, Decode.Invoke(objSMS, New Object() {Pair.Value}))
+
+        Next
+
+    End Sub
+
     <Fact>
     Public Sub ReadInboxRejectsUnknownTypeBeforeThePortAndFailsWithoutPort()
 
