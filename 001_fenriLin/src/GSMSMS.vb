@@ -3020,15 +3020,15 @@ Optional ByVal blnConcat As Boolean = False)
 
             End If
 
-            ' The SMSC length is in octets and includes the type octet: 12 digits give (12 + 2) /
-            ' 2 = 7.
-            strSMSCLen = fByteToHex(CInt((strSMSC.Length + 2) / 2))
+            ' The SMSC length is in octets and includes the type octet: 12 digits give (12 + 3) \
+            ' 2 = 7, and 11 digits, padded to 12, give 7 too.
+            strSMSCLen = fByteToHex((strSMSC.Length + 3) \ 2)
 
             strSMSCNum = sub_EncodeReverseOctetString(strSMSC)
 
             strSMSCPart = strSMSCLen & strSMSCType & strSMSCNum
 
-            mSMSCLen = strSMSC.Length + 4
+            mSMSCLen = strSMSCNum.Length + 4
 
         End If
 
@@ -4871,7 +4871,7 @@ L0:
 
             End If
 
-            strSMSCLen = fByteToHex(CInt((SMSC.Length + 2) / 2))
+            strSMSCLen = fByteToHex((SMSC.Length + 3) \ 2)
 
             strSMSCNum = sub_EncodeReverseOctetString(SMSC)
 
@@ -4879,7 +4879,7 @@ L0:
 
             ' The SMSC part's length in hex characters, which WapPushSend leaves out of the
             ' length.
-            WapPushCharEncodedLen = SMSC.Length + 4
+            WapPushCharEncodedLen = strSMSCNum.Length + 4
 
         End If
 
