@@ -1947,6 +1947,10 @@ Terminate:
 
                 mvarErrorDescription = StringTable.At(1635105055)
 
+            Case 3003
+
+                mvarErrorDescription = "The WAP push message could not be built."
+
         End Select
 
         mvarErrorNo = ErrorNo
@@ -2716,7 +2720,8 @@ Terminate:
 
     ''' <summary>
     ''' Builds the WAP push PDU into WapPushCommand for WapPushSend. An empty message or URL sets
-    ''' error 3001 or 3002 and returns False. Below enterprise level the trial notice is prepended.
+    ''' error 3001 or 3002, and a PDU that cannot be built error 3003, and each returns False.
+    ''' Below enterprise level the trial notice is prepended.
     ''' </summary>
     Public Function WapPushEncode(ByVal Destination As String, ByVal Message As String, ByVal URL As String, ByVal DelReport As Boolean) As Boolean
 
@@ -2742,7 +2747,13 @@ Terminate:
 
         End If
 
-        sub_WapPushEncode(Destination, Message, mvarSMSC, URL, mvarWapPushCreatedOn, mvarWapPushExpiryTime, DelReport, ValidityPeriodValue, mvarWapPushAction)
+        If Not sub_WapPushEncode(Destination, Message, mvarSMSC, URL, mvarWapPushCreatedOn, mvarWapPushExpiryTime, DelReport, ValidityPeriodValue, mvarWapPushAction) Then
+
+            sub_SetError(3003)
+
+            Exit Function
+
+        End If
 
         WapPushEncode = True
 
@@ -4808,13 +4819,13 @@ L0:
 
     End Sub
 
-    Private Sub sub_WapPushEncode(ByVal Destination As String, ByVal Message As String, ByVal SMSC As String, ByVal URL As String, _
+    Private Function sub_WapPushEncode(ByVal Destination As String, ByVal Message As String, ByVal SMSC As String, ByVal URL As String, _
    ByVal CreatedOn As Boolean, ByVal ExpiryTime As String, ByVal DelReport As Boolean, ByVal ValidityPeriod As String, _
-   ByVal Action As Integer)
+   ByVal Action As Integer) As Boolean
 
         Dim intIdPos As Integer
 
-        ' Any runtime error ends the build silently, and WapPushCommand keeps its earlier value.
+        ' Any runtime error ends the build with False, and WapPushCommand keeps its earlier value.
         On Error GoTo L6
 
         Dim strCreated, strDCS, strURLPrefix, strURLSuffix, strExpiry, strPDUType As String
@@ -4843,11 +4854,11 @@ L0:
 
         Dim dtParsed As DateTime
 
-        ' A destination shorter than 3 or longer than 20 characters returns without building
-        ' anything.
+        ' A destination shorter than 3 or longer than 20 characters returns False without
+        ' building anything.
         If Destination.Length < 3 Or Destination.Length > 20 Then
 
-            Exit Sub
+            Exit Function
 
         End If
 
@@ -5184,11 +5195,11 @@ L0:
 
         mWapPushLen = (strUDH & strWSPHeader & sbBuffer.ToString()).Length
 
-        Exit Sub
+        Return True
 
 L6:
 
-    End Sub
+    End Function
 
     ''' <summary>
     ''' Sends a USSD command

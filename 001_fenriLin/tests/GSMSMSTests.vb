@@ -29,7 +29,7 @@ Public Class GSMSMSTests
     End Sub
 
     <Fact>
-    Public Sub WapPushEncodeRejectsEmptyMessageAndUrlAndSendFailsWithoutPort()
+    Public Sub WapPushEncodeRejectsWhatItCannotBuildAndSendFailsWithoutPort()
 
         Dim objSMS As New GSMSMS()
 
@@ -40,6 +40,18 @@ Public Class GSMSMSTests
         Assert.False(objSMS.WapPushEncode("+441234567890", "Hello", " ", False))
 
         Assert.Equal(3002, objSMS.ErrorNo)
+
+        Assert.False(objSMS.WapPushEncode("12", "Hello", "http://wap.example", False))
+
+        Assert.Equal(3003, objSMS.ErrorNo)
+
+        objSMS.WapPushExpiryTime = "xH"
+
+        Assert.False(objSMS.WapPushEncode("+441234567890", "Hello", "http://wap.example", False))
+
+        Assert.Equal(3003, objSMS.ErrorNo)
+
+        objSMS.WapPushExpiryTime = String.Empty
 
         Assert.True(objSMS.WapPushEncode("+441234567890", "Hello", "http://wap.example", False))
 

@@ -1427,8 +1427,13 @@ namespace BrivoDex
 				string sPhoneNos = txtPhoneNo.Text;
 				string sWapPushUrl = txtWapPushUrl.Text;
 				// The message is encoded first so the library can measure the encoded result. The
-				// length check must come after this call and before WapPushSend.
-				objSMS.WapPushEncode(sPhoneNos, txtMessage.Text, sWapPushUrl, bDeliveryReport);
+				// length check must come after this call and before WapPushSend, and nothing is
+				// sent when the message could not be encoded.
+				if (objSMS.WapPushEncode(sPhoneNos, txtMessage.Text, sWapPushUrl, bDeliveryReport) == false)
+				{
+					MessageBox.Show(objSMS.ErrorDescription, "LC SMS CS DEMO", MessageBoxButtons.OK, MessageBoxIcon.Hand);
+					return;
+				}
 				if (objSMS.WapPushCheckLength() == false)
 				{
 					MessageBox.Show("Can not send the message since Wap Push message exceeds permissible length.", "LC SMS CS DEMO", MessageBoxButtons.OK, MessageBoxIcon.Asterisk);

@@ -65,5 +65,22 @@ namespace BrivoDex.Tests
                 Assert.True(form.gbWapPushPara.Enabled);
             }
         }
+
+        [Fact]
+        public void WapPushThatCannotBeBuiltIsReportedAndNotSent()
+        {
+            using (frmMain form = ShowMain())
+            using (MessageBoxCloser closer = new MessageBoxCloser())
+            {
+                form.rbWapPush.Checked = true;
+                form.chkExpiryTime.Checked = true;
+                form.txtExpiryTime.Text = "x";
+                form.txtPhoneNo.Text = "+441234567890";
+                form.txtMessage.Text = "Hello";
+                form.btnSendMsg.PerformClick();
+                Assert.Equal(1, closer.Closed);
+                Assert.Equal(3003, frmMain.objSMS.ErrorNo);
+            }
+        }
     }
 }
