@@ -5407,6 +5407,13 @@ L6:
 
         Dim modemKey As RegistryKey = Registry.LocalMachine.OpenSubKey(StringTable.At(1635103429), False)
 
+        ' The key is missing when the system has no serial ports.
+        If modemKey Is Nothing Then
+
+            Return New String() {}
+
+        End If
+
         strValues = modemKey.GetValueNames
 
         ReDim LComPort(UBound(strValues))
@@ -5431,7 +5438,7 @@ L6:
 
         Next
 
-        Registry.LocalMachine.Close()
+        modemKey.Close()
 
         Return LComPort
 
