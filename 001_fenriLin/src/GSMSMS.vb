@@ -5498,7 +5498,7 @@ L6:
 
                     Thread.Sleep(5)
 
-                    mth_GDPReady = myCom.ReadString()
+                    mth_GDPReady = mth_GDPReady & myCom.ReadString()
 
                 Loop Until mth_GDPReady.IndexOf(StringTable.At(1635106200)) >= 0 Or mth_GDPReady.IndexOf(StringTable.At(1635106484)) >= 0 Or _
                      Environment.TickCount - Start > Pl
@@ -5519,7 +5519,7 @@ L6:
 
                             Thread.Sleep(5)
 
-                            mth_GDPReady = myCom.ReadString()
+                            mth_GDPReady = mth_GDPReady & myCom.ReadString()
 
                         Loop Until mth_GDPReady.IndexOf(StringTable.At(1635106200)) >= 0 Or mth_GDPReady.IndexOf(StringTable.At(1635106484)) >= 0 Or _
                              Environment.TickCount - Start > Pl
