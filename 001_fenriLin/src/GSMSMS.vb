@@ -1562,7 +1562,8 @@ CheckModemReady:
 
                 mSMSCSet = False
 
-                If (mvarLog = True) Then
+                ' A log file opened while Log was on is closed even if Log was turned off since.
+                If Not FileNo = 0 Then
 
                     Call CloseLog()
 
@@ -5366,6 +5367,8 @@ L6:
         End Try
 
         FileClose(FileNo) ' Close file.
+
+        FileNo = 0
 
     End Sub
 
