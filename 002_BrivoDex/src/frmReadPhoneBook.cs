@@ -135,10 +135,16 @@ namespace BrivoDex
         {
            if (chkPBTimer.Checked)
             {
-                // Interval is in milliseconds, so "5" seconds becomes 5000. Convert.ToInt32 throws
-                // on empty or non-numeric text, and Timer.Interval rejects zero or negative
-                // values, so the box must hold a positive whole number.
-                tmrReadPB.Interval = Convert.ToInt32(txtInterval.Text) * 1000;
+                // Interval is in milliseconds, so "5" seconds becomes 5000. Text that is not a
+                // whole number of seconds from 1 up is rejected and the box is unticked again.
+                int intInterval;
+                if (!int.TryParse(txtInterval.Text, out intInterval) || intInterval < 1 || intInterval > int.MaxValue / 1000)
+                {
+                    MessageBox.Show("Please enter the interval as a whole number of seconds.", "LC SMS CS DEMO", MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+                    chkPBTimer.Checked = false;
+                    return;
+                }
+                tmrReadPB.Interval = intInterval * 1000;
                 tmrReadPB.Enabled = true;
             }
             else

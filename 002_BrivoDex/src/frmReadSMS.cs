@@ -178,9 +178,16 @@ namespace BrivoDex
         {
             if (chkInboxTimer.Checked)
             {
-                // Seconds to milliseconds, e.g. "5" gives 5000. Non-numeric text throws
-                // FormatException, and zero or less makes the Interval setter throw.
-                tmrReadInbox.Interval = (Convert.ToInt32(txtInterval.Text)) * 1000;
+                // Seconds to milliseconds, e.g. "5" gives 5000. Text that is not a whole number
+                // of seconds from 1 up is rejected and the box is unticked again.
+                int intInterval;
+                if (!int.TryParse(txtInterval.Text, out intInterval) || intInterval < 1 || intInterval > int.MaxValue / 1000)
+                {
+                    MessageBox.Show("Please enter the interval as a whole number of seconds.", "LC SMS CS DEMO", MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+                    chkInboxTimer.Checked = false;
+                    return;
+                }
+                tmrReadInbox.Interval = intInterval * 1000;
                 tmrReadInbox.Enabled = true;
                 mblnTimerEnabled = true;
             }
