@@ -72,9 +72,8 @@ namespace BrivoDex
 
         private void tmrReadPB_Tick(object sender, EventArgs e)
         {
-            // The timer is stopped for the whole read and restarted only on the success path at
-            // the end. Re-entrant ticks cannot pile up behind a slow phone read, but an early
-            // return on a memory-selection error leaves the timer off.
+            // The timer is stopped for the whole read and restarted when it ends, on every path,
+            // so re-entrant ticks cannot pile up behind a slow phone read or an error box.
             tmrReadPB.Enabled = false;
             this.Enabled = false;
             this.Cursor = Cursors.WaitCursor;
@@ -91,6 +90,7 @@ namespace BrivoDex
             {
                 MessageBox.Show(frmMain.objSMS.ErrorDescription, "LC SMS CS DEMO", MessageBoxButtons.OK, MessageBoxIcon.Information);
                 this.Enabled = true;
+                tmrReadPB.Enabled = true;
                 this.Cursor = Cursors.Default;
                 return;
             }

@@ -35,5 +35,23 @@ namespace BrivoDex.Tests
                 Assert.Equal(4, closer.Closed);
             }
         }
+
+        [Fact]
+        public void TimedPhoneBookReadKeepsPollingAfterTheMemoryCannotBeSelected()
+        {
+            frmMain.objSMS = new fenriLin.GSMSMS();
+            using (frmReadPhoneBook phoneBook = new frmReadPhoneBook())
+            using (MessageBoxCloser closer = new MessageBoxCloser())
+            {
+                phoneBook.Show();
+                phoneBook.txtInterval.Text = "1";
+                phoneBook.chkPBTimer.Checked = true;
+                closer.WaitForBox(5000);
+                Assert.Equal(1, closer.Closed);
+                Assert.Equal(2, frmMain.objSMS.ErrorNo);
+                Assert.True(phoneBook.tmrReadPB.Enabled);
+                phoneBook.chkPBTimer.Checked = false;
+            }
+        }
     }
 }
