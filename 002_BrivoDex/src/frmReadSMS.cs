@@ -183,7 +183,7 @@ namespace BrivoDex
                 int intInterval;
                 if (!int.TryParse(txtInterval.Text, out intInterval) || intInterval < 1 || intInterval > int.MaxValue / 1000)
                 {
-                    MessageBox.Show("Please enter the interval as a whole number of seconds.", "LC SMS CS DEMO", MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+                    MessageBox.Show("Please enter the interval as a whole number of seconds, 1 or more.", "LC SMS CS DEMO", MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
                     chkInboxTimer.Checked = false;
                     return;
                 }
