@@ -4,7 +4,8 @@ using System.Windows.Forms;
 namespace BrivoDex.Tests
 {
     // The demo reports through modal message boxes. While one is shown, this closes it and
-    // counts it, so a test can go on and check what the form did after the box.
+    // counts it, so a test can go on and check what the form did after the box. Mono shows a
+    // message box as a form of its own, named MessageBoxForm.
     internal sealed class MessageBoxCloser : IDisposable
     {
         private readonly Timer mTimer = new Timer { Interval = 50 };
