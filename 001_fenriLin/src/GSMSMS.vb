@@ -8,13 +8,13 @@ Partial Public Class GSMSMS
 
     Dim mvarLogPath As String = String.Empty
 
-    Dim CMDAtStart As String = String.Empty
+    Dim mLogEntry As String = String.Empty
 
     Dim FileNo As Integer
 
     Dim WapPushCommand As String = String.Empty
 
-    Dim WapPushCharEncodedLen As Integer
+    Dim mWapPushSMSCLen As Integer
 
     Dim mWapPushLen As Integer
 
@@ -22,7 +22,7 @@ Partial Public Class GSMSMS
 
     Dim mSMSCLen As Integer
 
-    Dim strInboxHeader() As String
+    Dim strInboxPDU() As String
 
     Dim strInboxIndex() As String
 
@@ -84,7 +84,7 @@ Partial Public Class GSMSMS
 
     Dim mvarSMSRetry As Integer
 
-    Dim mvarStopAtDelRep As Boolean
+    Dim mvarPortOpen As Boolean
 
     Dim mvarErrorDescription As String = String.Empty
 
@@ -133,7 +133,7 @@ Partial Public Class GSMSMS
         mvarWapPushCreatedOn = False
         mvarWapPushExpiryTime = String.Empty
         mvarWapPushAction = 1
-        mvarStopAtDelRep = False
+        mvarPortOpen = False
         mSMSCSet = False
         ' Starts at trial level until License succeeds.
         mvarLicenseType = LicenseLevel.licTrial
@@ -141,7 +141,7 @@ Partial Public Class GSMSMS
         mvarInboxConcatenate = False
         mvarLog = False
         mvarLogPath = StringTable.At(1635105792)
-        ReDim strInboxHeader(0), strInboxIndex(0), strInboxMessage(0), strInboxSMSC(0), strInboxPhone(0), strInboxTime(0), strInboxPart(0)
+        ReDim strInboxPDU(0), strInboxIndex(0), strInboxMessage(0), strInboxSMSC(0), strInboxPhone(0), strInboxTime(0), strInboxPart(0)
 
     End Sub
 
@@ -1398,10 +1398,10 @@ Partial Public Class GSMSMS
 
         Dim RecvAnswer As String = String.Empty
 
-        ' mvarStopAtDelRep is true while the port is open. Every public operation calls this
+        ' mvarPortOpen is true while the port is open. Every public operation calls this
         ' first. Once the port is open it returns True at once, without clearing the error, until
         ' CloseCOMPort.
-        If (mvarStopAtDelRep = False) Then
+        If (mvarPortOpen = False) Then
 
             sub_ClearError()
 
@@ -1522,15 +1522,15 @@ CheckModemReady:
             Else
 
                 ' Marks the port open. Logging starts here only if Log is already on.
-                mvarStopAtDelRep = True
+                mvarPortOpen = True
 
                 If (mvarLog = True) Then
 
                     Call OpenLog()
 
-                    CMDAtStart = StringTable.At(1635106488) & mvarCOMPort & StringTable.At(1635106476) & modemString & StringTable.At(1635106516)
+                    mLogEntry = StringTable.At(1635106488) & mvarCOMPort & StringTable.At(1635106476) & modemString & StringTable.At(1635106516)
 
-                    Call sub_InsertCommand()
+                    Call sub_WriteLogEntry()
 
                 End If
 
@@ -1552,11 +1552,11 @@ CheckModemReady:
 
         ' Returns True only when an open port was closed. mSMSCSet is reset so the next send
         ' repeats the setup command.
-        If (mvarStopAtDelRep = True) Then
+        If (mvarPortOpen = True) Then
 
             If myCom.Close() = True Then
 
-                mvarStopAtDelRep = False
+                mvarPortOpen = False
 
                 openCOMError = True
 
@@ -1615,15 +1615,15 @@ RepeatSendCommand:
             ' The PIN command is logged with its argument masked.
             If Command.StartsWith(StringTable.At(1635105897), StringComparison.Ordinal) Then
 
-                CMDAtStart = StringTable.At(1635106508) & Environment.NewLine & StringTable.At(1635105897) & "****"
+                mLogEntry = StringTable.At(1635106508) & Environment.NewLine & StringTable.At(1635105897) & "****"
 
             Else
 
-                CMDAtStart = StringTable.At(1635106508) & Environment.NewLine & Command
+                mLogEntry = StringTable.At(1635106508) & Environment.NewLine & Command
 
             End If
 
-            Call sub_InsertCommand()
+            Call sub_WriteLogEntry()
 
         End If
 
@@ -1687,9 +1687,9 @@ RepeatSendCommand:
 
         If (mvarLog = True) Then
 
-            CMDAtStart = StringTable.At(1635106545) & Loc_MyBuff.ToString()
+            mLogEntry = StringTable.At(1635106545) & Loc_MyBuff.ToString()
 
-            Call sub_InsertCommand()
+            Call sub_WriteLogEntry()
 
         End If
 
@@ -1770,9 +1770,9 @@ RepeatSendCommand:
 
         If mvarLog = True Then
 
-            CMDAtStart = StringTable.At(1635106508) & Environment.NewLine & Command
+            mLogEntry = StringTable.At(1635106508) & Environment.NewLine & Command
 
-            Call sub_InsertCommand()
+            Call sub_WriteLogEntry()
 
         End If
 
@@ -1834,9 +1834,9 @@ RepeatSendCommand:
 
         If mvarLog = True Then
 
-            CMDAtStart = StringTable.At(1635106545) & Loc_MyBuff.ToString()
+            mLogEntry = StringTable.At(1635106545) & Loc_MyBuff.ToString()
 
-            Call sub_InsertCommand()
+            Call sub_WriteLogEntry()
 
         End If
 
@@ -2022,9 +2022,9 @@ Terminate:
 
                 If mvarLog = True Then
 
-                    CMDAtStart = StringTable.At(1635106508) & Environment.NewLine & strCommand
+                    mLogEntry = StringTable.At(1635106508) & Environment.NewLine & strCommand
 
-                    Call sub_InsertCommand()
+                    Call sub_WriteLogEntry()
 
                 End If
 
@@ -2059,9 +2059,9 @@ Terminate:
 
                 If mvarLog = True Then
 
-                    CMDAtStart = StringTable.At(1635106545) & RecvAnswer
+                    mLogEntry = StringTable.At(1635106545) & RecvAnswer
 
-                    Call sub_InsertCommand()
+                    Call sub_WriteLogEntry()
 
                 End If
 
@@ -2075,9 +2075,9 @@ Terminate:
 
                 If mvarLog = True Then
 
-                    CMDAtStart = StringTable.At(1635106508) & Environment.NewLine & mPDUCommands(intIdx) & Chr(26)
+                    mLogEntry = StringTable.At(1635106508) & Environment.NewLine & mPDUCommands(intIdx) & Chr(26)
 
-                    Call sub_InsertCommand()
+                    Call sub_WriteLogEntry()
 
                 End If
 
@@ -2129,9 +2129,9 @@ Terminate:
 
                 If mvarLog = True Then
 
-                    CMDAtStart = StringTable.At(1635106545) & RecvAnswer
+                    mLogEntry = StringTable.At(1635106545) & RecvAnswer
 
-                    Call sub_InsertCommand()
+                    Call sub_WriteLogEntry()
 
                 End If
 
@@ -2479,7 +2479,7 @@ Terminate:
 
             End If
 
-            ReDim strInboxHeader(0)
+            ReDim strInboxPDU(0)
 
             ReDim strInboxIndex(0)
 
@@ -2503,9 +2503,9 @@ Terminate:
 
                 If mvarLog = True Then
 
-                    CMDAtStart = StringTable.At(1635106508) & Environment.NewLine & strCommand
+                    mLogEntry = StringTable.At(1635106508) & Environment.NewLine & strCommand
 
-                    Call sub_InsertCommand()
+                    Call sub_WriteLogEntry()
 
                 End If
 
@@ -2547,9 +2547,9 @@ Terminate:
 
                     If mvarLog = True Then
 
-                        CMDAtStart = StringTable.At(1635106545) & strBuffer
+                        mLogEntry = StringTable.At(1635106545) & strBuffer
 
-                        Call sub_InsertCommand()
+                        Call sub_WriteLogEntry()
 
                     End If
 
@@ -2665,7 +2665,7 @@ Terminate:
 
         blnResult = InboxDelete(1)
 
-        ReDim strInboxHeader(0)
+        ReDim strInboxPDU(0)
 
         ReDim strInboxIndex(0)
 
@@ -2778,7 +2778,7 @@ Terminate:
 
     ''' <summary>
     ''' Sends the WapPushCommand built by WapPushEncode with the same setup, prompt, retry and error
-    ''' handling as sub_SendPDU. WapPushCharEncodedLen plays the part of mSMSCLen. Returns the
+    ''' handling as sub_SendPDU. mWapPushSMSCLen plays the part of mSMSCLen. Returns the
     ''' message reference, or an empty string on failure.
     ''' </summary>
     Public Function WapPushSend() As String
@@ -2823,7 +2823,7 @@ Terminate:
 
         End If
 
-        strCommand = StringTable.At(1635105058) & CStr((WapPushCommand.Length - WapPushCharEncodedLen) / 2) & StringTable.At(1635106500)
+        strCommand = StringTable.At(1635105058) & CStr((WapPushCommand.Length - mWapPushSMSCLen) / 2) & StringTable.At(1635106500)
 
         intRetry = 0
 
@@ -2831,9 +2831,9 @@ Terminate:
 
             If (mvarLog = True) Then
 
-                CMDAtStart = StringTable.At(1635106508) & Environment.NewLine & strCommand
+                mLogEntry = StringTable.At(1635106508) & Environment.NewLine & strCommand
 
-                Call sub_InsertCommand()
+                Call sub_WriteLogEntry()
 
             End If
 
@@ -2867,9 +2867,9 @@ Terminate:
 
             If mvarLog = True Then
 
-                CMDAtStart = StringTable.At(1635106545) & RecvAnswer
+                mLogEntry = StringTable.At(1635106545) & RecvAnswer
 
-                Call sub_InsertCommand()
+                Call sub_WriteLogEntry()
 
             End If
 
@@ -2883,9 +2883,9 @@ Terminate:
 
             If mvarLog = True Then
 
-                CMDAtStart = StringTable.At(1635106508) & Environment.NewLine & WapPushCommand & Chr(26)
+                mLogEntry = StringTable.At(1635106508) & Environment.NewLine & WapPushCommand & Chr(26)
 
-                Call sub_InsertCommand()
+                Call sub_WriteLogEntry()
 
             End If
 
@@ -2931,9 +2931,9 @@ Terminate:
 
             If mvarLog = True Then
 
-                CMDAtStart = StringTable.At(1635106545) & RecvAnswer
+                mLogEntry = StringTable.At(1635106545) & RecvAnswer
 
-                Call sub_InsertCommand()
+                Call sub_WriteLogEntry()
 
             End If
 
@@ -4270,7 +4270,7 @@ L0:
 
         intCount = 0
 
-        ReDim strInboxHeader(0)
+        ReDim strInboxPDU(0)
 
         intPos = InStr(intPos, strList, StringTable.At(1635102947))
 
@@ -4278,7 +4278,7 @@ L0:
 
             intCount = intCount + 1
 
-            ReDim Preserve strInboxHeader(intCount)
+            ReDim Preserve strInboxPDU(intCount)
 
             ReDim Preserve strInboxIndex(intCount)
 
@@ -4294,13 +4294,13 @@ L0:
 
             intEnd = InStr(intStart, strList, Environment.NewLine)
 
-            strInboxHeader(intCount) = Mid(strList, intStart, intEnd - intStart)
+            strInboxPDU(intCount) = Mid(strList, intStart, intEnd - intStart)
 
             intPos = InStr(intEnd, strList, StringTable.At(1635102947))
 
         Loop
 
-        intUpper = strInboxHeader.GetUpperBound(0)
+        intUpper = strInboxPDU.GetUpperBound(0)
 
         ReDim strInboxMessage(intUpper)
 
@@ -4331,9 +4331,9 @@ L0:
 
         Dim UDH As String
 
-        For i = 1 To strInboxHeader.GetUpperBound(0)
+        For i = 1 To strInboxPDU.GetUpperBound(0)
 
-            sub_StripDeliveredEntry(strInboxHeader(i))
+            sub_StripDeliveredEntry(strInboxPDU(i))
 
             strInboxSMSC(i) = mth_SMSC
 
@@ -4644,7 +4644,7 @@ L0:
 
         tmpByte = New StringBuilder
 
-        k = strInboxHeader.GetUpperBound(0)
+        k = strInboxPDU.GetUpperBound(0)
 
         intI = 1
 
@@ -4786,13 +4786,13 @@ L0:
     ''' </summary>
     Private Sub sub_StrDelete(ByVal intIndex As Integer)
 
-        Dim intLast As Integer = strInboxHeader.GetUpperBound(0) - 1
+        Dim intLast As Integer = strInboxPDU.GetUpperBound(0) - 1
 
         Dim intPos, i As Integer
 
         For i = intIndex To intLast
 
-            strInboxHeader(i) = strInboxHeader(i + 1)
+            strInboxPDU(i) = strInboxPDU(i + 1)
 
             strInboxIndex(i) = strInboxIndex(i + 1)
 
@@ -4816,7 +4816,7 @@ L0:
 
         Next
 
-        ReDim Preserve strInboxHeader(intLast), strInboxIndex(intLast), strInboxPDUType(intLast), strInboxMemoryParts(intLast), strInboxMessage(intLast), strInboxSMSC(intLast), strInboxPhone(intLast), strInboxTime(intLast), strInboxPart(intLast)
+        ReDim Preserve strInboxPDU(intLast), strInboxIndex(intLast), strInboxPDUType(intLast), strInboxMemoryParts(intLast), strInboxMessage(intLast), strInboxSMSC(intLast), strInboxPhone(intLast), strInboxTime(intLast), strInboxPart(intLast)
 
     End Sub
 
@@ -4867,7 +4867,7 @@ L0:
 
             strSMSCPart = StringTable.At(1635104492)
 
-            WapPushCharEncodedLen = 2
+            mWapPushSMSCLen = 2
 
         Else
 
@@ -4891,7 +4891,7 @@ L0:
 
             ' The SMSC part's length in hex characters, which WapPushSend leaves out of the
             ' length.
-            WapPushCharEncodedLen = strSMSCNum.Length + 4
+            mWapPushSMSCLen = strSMSCNum.Length + 4
 
         End If
 
@@ -5240,9 +5240,9 @@ L6:
 
         If (mvarLog = True) Then
 
-            CMDAtStart = StringTable.At(1635106508) & Environment.NewLine & strCommand
+            mLogEntry = StringTable.At(1635106508) & Environment.NewLine & strCommand
 
-            Call sub_InsertCommand()
+            Call sub_WriteLogEntry()
 
         End If
 
@@ -5290,9 +5290,9 @@ L6:
 
         If mvarLog = True Then
 
-            CMDAtStart = StringTable.At(1635106545) & USSDText
+            mLogEntry = StringTable.At(1635106545) & USSDText
 
-            Call sub_InsertCommand()
+            Call sub_WriteLogEntry()
 
         End If
 
@@ -5342,7 +5342,7 @@ L6:
 
     End Sub
 
-    Private Sub sub_InsertCommand()
+    Private Sub sub_WriteLogEntry()
 
         ' FileNo 0 means no log file is open yet; the first entry opens it.
         If FileNo = 0 Then
@@ -5351,7 +5351,7 @@ L6:
 
         End If
 
-        PrintLine(FileNo, Environment.NewLine & DateTime.Now.ToString & StringTable.At(1635103417) & CMDAtStart)
+        PrintLine(FileNo, Environment.NewLine & DateTime.Now.ToString & StringTable.At(1635103417) & mLogEntry)
 
     End Sub
 
@@ -5450,7 +5450,7 @@ L6:
     ''' <summary>
     ''' Probes a port with the current serial settings and returns the port name joined to the model
     ''' text, or Nothing. Timeout here is in milliseconds, unlike the Timeout property. The port is
-    ''' closed again on every path. mvarStopAtDelRep is not changed, so the instance does not count
+    ''' closed again on every path. mvarPortOpen is not changed, so the instance does not count
     ''' the port as open.
     ''' </summary>
     Public Function DetectModem(ByVal COMPort As String, ByVal Timeout As Integer) As String
@@ -5611,9 +5611,9 @@ L6:
 
         If (mvarLog = True) Then
 
-            CMDAtStart = StringTable.At(1635106508) & Environment.NewLine & DIALCMD
+            mLogEntry = StringTable.At(1635106508) & Environment.NewLine & DIALCMD
 
-            Call sub_InsertCommand()
+            Call sub_WriteLogEntry()
 
         End If
 
@@ -5659,9 +5659,9 @@ L6:
 
         If mvarLog = True Then
 
-            CMDAtStart = StringTable.At(1635106545) & tmpReadCmdString
+            mLogEntry = StringTable.At(1635106545) & tmpReadCmdString
 
-            Call sub_InsertCommand()
+            Call sub_WriteLogEntry()
 
         End If
 
