@@ -29,7 +29,7 @@ Partial Public Class GSMSMS
 
             End If
 
-            If RecvCmd("AT+CPBS=""" & sub_StripControl(value) & """") = String.Empty Then
+            If RecvCmd("AT+CPBS=""" & fStripControl(value) & """") = String.Empty Then
 
                 sub_SetError(2005)
 

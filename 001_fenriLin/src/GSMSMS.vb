@@ -542,7 +542,7 @@ Partial Public Class GSMSMS
                 If Not OpenCOMPort() Then
                     Exit Property
                 Else
-                    value = sub_StripControl(value)
+                    value = fStripControl(value)
 
                     RecvAnswer = RecvCmd(StringTable.At(1635105910))
 
@@ -1121,7 +1121,7 @@ Partial Public Class GSMSMS
 
             End If
 
-            RecvAnswer = RecvCmd(StringTable.At(1635106138) & """" & sub_StripControl(value) & """")
+            RecvAnswer = RecvCmd(StringTable.At(1635106138) & """" & fStripControl(value) & """")
 
             If RecvAnswer = String.Empty Then
 
@@ -1256,7 +1256,7 @@ Partial Public Class GSMSMS
                     ' fGSMEncode reports an extension-table character as 27 followed by its
                     ' extension code in decimal, so 2740 is escape 27 plus code 40. Each such
                     ' character is rewritten as Chr(255), which fGSMEncode maps back to 27, plus a
-                    ' character whose own code is the extension code. sub_MsgSegment then packs
+                    ' character whose own code is the extension code. fMsgSegment then packs
                     ' the pair as two septets. Other four- or five-digit results match no case and
                     ' leave the text as it is.
                     If CStr(intEncoded).Length = 4 Or CStr(intEncoded).Length = 5 Then
@@ -1364,19 +1364,19 @@ Partial Public Class GSMSMS
 
         End Select
 
-        ' The full rewritten text goes in here, and sub_Send splits it into parts.
+        ' The full rewritten text goes in here, and sub_BuildPDUs splits it into parts.
         If mvarConcatenate And IsMultiPart Then
 
-            sub_Send(DestinationNo, MessageText, mvarSMSC, mvarCharEncoding, ValidityPeriodValue, DelReport, Alert, True)
+            sub_BuildPDUs(DestinationNo, MessageText, mvarSMSC, mvarCharEncoding, ValidityPeriodValue, DelReport, Alert, True)
 
         Else
 
-            sub_Send(DestinationNo, msgText, mvarSMSC, mvarCharEncoding, ValidityPeriodValue, DelReport, Alert)
+            sub_BuildPDUs(DestinationNo, msgText, mvarSMSC, mvarCharEncoding, ValidityPeriodValue, DelReport, Alert)
 
         End If
 
-        ' sub_SendPDU sends whatever mPDUCommands holds when it runs.
-        Return sub_SendPDU()
+        ' fSendPDU sends whatever mPDUCommands holds when it runs.
+        Return fSendPDU()
 
     End Function
 
@@ -1964,7 +1964,7 @@ Terminate:
     ''' wait for the '&gt;' prompt, PDU plus Ctrl-Z, then wait for the final reply. Returns the
     ''' message reference of the last part, or an empty string on failure.
     ''' </summary>
-    Private Function sub_SendPDU() As String
+    Private Function fSendPDU() As String
 
         Dim intRetry As Integer
 
@@ -1972,7 +1972,7 @@ Terminate:
 
         Dim RecvAnswer As String = String.Empty
 
-        sub_SendPDU = String.Empty
+        fSendPDU = String.Empty
 
         sub_ClearError()
 
@@ -2165,7 +2165,7 @@ Terminate:
 
         Next
 
-        sub_SendPDU = fMessageReference(RecvAnswer)
+        fSendPDU = fMessageReference(RecvAnswer)
 
     End Function
 
@@ -2748,7 +2748,7 @@ Terminate:
 
         End If
 
-        If Not sub_WapPushEncode(Destination, Message, mvarSMSC, URL, mvarWapPushCreatedOn, mvarWapPushExpiryTime, DelReport, ValidityPeriodValue, mvarWapPushAction) Then
+        If Not fWapPushEncode(Destination, Message, mvarSMSC, URL, mvarWapPushCreatedOn, mvarWapPushExpiryTime, DelReport, ValidityPeriodValue, mvarWapPushAction) Then
 
             sub_SetError(3003)
 
@@ -2778,7 +2778,7 @@ Terminate:
 
     ''' <summary>
     ''' Sends the WapPushCommand built by WapPushEncode with the same setup, prompt, retry and error
-    ''' handling as sub_SendPDU. mWapPushSMSCLen plays the part of mSMSCLen. Returns the
+    ''' handling as fSendPDU. mWapPushSMSCLen plays the part of mSMSCLen. Returns the
     ''' message reference, or an empty string on failure.
     ''' </summary>
     Public Function WapPushSend() As String
@@ -2964,7 +2964,7 @@ Terminate:
     ''' blnConcat is set. For 7-bit, strMessage must already carry the escape rewrite done in
     ''' SendMessage.
     ''' </summary>
-    Private Sub sub_Send(ByVal strDestination As String, ByVal strMessage As String, _
+    Private Sub sub_BuildPDUs(ByVal strDestination As String, ByVal strMessage As String, _
 ByVal strSMSC As String, ByVal intEncoding As Integer, ByVal strValidity As String, _
 ByVal blnDelReport As Boolean, ByVal blnAlert As Boolean, _
 Optional ByVal blnConcat As Boolean = False)
@@ -3007,7 +3007,7 @@ Optional ByVal blnConcat As Boolean = False)
 
         strUD = String.Empty
 
-        ' mSMSCLen records how many hex characters the SMSC part takes, so sub_SendPDU can leave
+        ' mSMSCLen records how many hex characters the SMSC part takes, so fSendPDU can leave
         ' it out of the length. Without an SMSC the part is one octet, 2 characters. With one it
         ' holds the length octet, the type octet and the digits, so 12 digits give 16.
         If strSMSC.Trim().Length = 0 Then
@@ -3036,7 +3036,7 @@ Optional ByVal blnConcat As Boolean = False)
             ' 2 = 7, and 11 digits, padded to 12, give 7 too.
             strSMSCLen = fByteToHex((strSMSC.Length + 3) \ 2)
 
-            strSMSCNum = sub_EncodeReverseOctetString(strSMSC)
+            strSMSCNum = fEncodeReverseOctetString(strSMSC)
 
             strSMSCPart = strSMSCLen & strSMSCType & strSMSCNum
 
@@ -3071,7 +3071,7 @@ Optional ByVal blnConcat As Boolean = False)
         ' The destination length counts digits, not octets.
         strDALen = fByteToHex(strDestination.Length)
 
-        strDA = sub_EncodeReverseOctetString(strDestination)
+        strDA = fEncodeReverseOctetString(strDestination)
 
         strPID = StringTable.At(1635104492)
 
@@ -3106,7 +3106,7 @@ Optional ByVal blnConcat As Boolean = False)
 
                 Case StringTable.At(1635104492), StringTable.At(1635104291)
 
-                    strUD = sub_MsgSegment(strMessage, False)
+                    strUD = fMsgSegment(strMessage, False)
 
                 Case StringTable.At(1635104349), StringTable.At(1635104340)
 
@@ -3158,7 +3158,7 @@ Optional ByVal blnConcat As Boolean = False)
                     ' part's UDL is its character count plus 7 septets of header and fill bit.
                     ' Example: 200 characters give 2 parts, and the last has 48 characters and UDL
                     ' 200 − 1 − 152 + 8 = 55.
-                    intParts = sub_Divider(Len(strMessage), 152)
+                    intParts = fDivider(Len(strMessage), 152)
 
                     ReDim strUDParts(intParts - 1)
 
@@ -3172,7 +3172,7 @@ Optional ByVal blnConcat As Boolean = False)
 
                     For i = 0 To intParts - 1
 
-                        strUDParts(i) = sub_MsgSegment(Mid(strMessage, intPos, 152), True)
+                        strUDParts(i) = fMsgSegment(Mid(strMessage, intPos, 152), True)
 
                         strUDHParts(i) = StringTable.At(1635104368) & strRef & fByteToHex(intParts) & fByteToHex(i + 1)
 
@@ -3188,7 +3188,7 @@ Optional ByVal blnConcat As Boolean = False)
 
                     ' 8-bit parts carry 134 characters, which is 268 hex digits. The UDL is header
                     ' plus data in octets.
-                    intParts = sub_Divider(Len(strMessage), 134)
+                    intParts = fDivider(Len(strMessage), 134)
 
                     ReDim strUDParts(intParts - 1)
 
@@ -3224,7 +3224,7 @@ Optional ByVal blnConcat As Boolean = False)
 
                     ' Unicode parts carry 67 characters at four hex digits each, which is also 268
                     ' digits or 134 octets.
-                    intParts = sub_Divider(Len(strMessage), 67)
+                    intParts = fDivider(Len(strMessage), 67)
 
                     ReDim strUDParts(intParts - 1)
 
@@ -3284,7 +3284,7 @@ L0:
     ''' fHexDigitToInt maps to 15. Example: '12345' is padded to six characters, and the pairs 12,
     ''' 34, 5+filler come out as 21, 43, filler+5.
     ''' </summary>
-    Private Function sub_EncodeReverseOctetString(ByVal strValue As String) As String
+    Private Function fEncodeReverseOctetString(ByVal strValue As String) As String
 
         Dim l As String
 
@@ -3308,7 +3308,7 @@ L0:
 
         Next
 
-        sub_EncodeReverseOctetString = Ac.ToString()
+        fEncodeReverseOctetString = Ac.ToString()
 
     End Function
 
@@ -3318,7 +3318,7 @@ L0:
     ''' bits, and octets are cut from the right end. Example: two characters give 14 bits, one full
     ''' octet plus a 6-bit last octet.
     ''' </summary>
-    Private Function sub_MsgSegment(ByVal strText As String, ByVal blnFill As Boolean) As String
+    Private Function fMsgSegment(ByVal strText As String, ByVal blnFill As Boolean) As String
 
         Dim intChar As Integer
 
@@ -3363,7 +3363,7 @@ L0:
 
         ASCIIBufferActual.Append(fBinaryToHex(Loc_BDATA))
 
-        sub_MsgSegment = ASCIIBufferActual.ToString
+        fMsgSegment = ASCIIBufferActual.ToString
 
     End Function
 
@@ -3803,7 +3803,7 @@ L0:
 
         ' Swapping nibble pairs is its own inverse, so the encoder also un-swaps. 14 characters
         ' are even, so no filler is added.
-        HoldNumber = sub_EncodeReverseOctetString(HoldNumber)
+        HoldNumber = fEncodeReverseOctetString(HoldNumber)
 
         ReDim tmp_str(10)
 
@@ -3846,7 +3846,7 @@ L0:
 
             Position = Position + 2 + CInt(mth_UDHLen) * 2
 
-            ' This is the same header that sub_WapPushEncode puts on WAP push messages. Such an
+            ' This is the same header that fWapPushEncode puts on WAP push messages. Such an
             ' entry gets a fixed text and its body is not decoded.
             If mth_UDH = StringTable.At(1635104687) Then
 
@@ -4820,7 +4820,7 @@ L0:
 
     End Sub
 
-    Private Function sub_WapPushEncode(ByVal Destination As String, ByVal Message As String, ByVal SMSC As String, ByVal URL As String, _
+    Private Function fWapPushEncode(ByVal Destination As String, ByVal Message As String, ByVal SMSC As String, ByVal URL As String, _
    ByVal CreatedOn As Boolean, ByVal ExpiryTime As String, ByVal DelReport As Boolean, ByVal ValidityPeriod As String, _
    ByVal Action As Integer) As Boolean
 
@@ -4885,7 +4885,7 @@ L0:
 
             strSMSCLen = fByteToHex((SMSC.Length + 3) \ 2)
 
-            strSMSCNum = sub_EncodeReverseOctetString(SMSC)
+            strSMSCNum = fEncodeReverseOctetString(SMSC)
 
             strSMSCPart = strSMSCLen & strSMSCType & strSMSCNum
 
@@ -4913,7 +4913,7 @@ L0:
 
         strDALen = fByteToHex(Destination.Length)
 
-        strDA = sub_EncodeReverseOctetString(Destination)
+        strDA = fEncodeReverseOctetString(Destination)
 
         strPID = StringTable.At(1635104492)
 
@@ -5236,7 +5236,7 @@ L6:
 
         USSDText = String.Empty
 
-        strCommand = StringTable.At(1635103043) & """" & sub_StripControl(strCommand) & """" & StringTable.At(1635103100)
+        strCommand = StringTable.At(1635103043) & """" & fStripControl(strCommand) & """" & StringTable.At(1635103100)
 
         If (mvarLog = True) Then
 
@@ -5323,7 +5323,7 @@ L6:
     ''' Removes CR, LF, Ctrl-Z and double quotes: CR ends an AT command line, Ctrl-Z ends a PDU and
     ''' a quote ends a quoted argument. Nothing becomes an empty string.
     ''' </summary>
-    Private Function sub_StripControl(ByVal strValue As String) As String
+    Private Function fStripControl(ByVal strValue As String) As String
 
         Return If(strValue, String.Empty).Replace(vbCr, String.Empty).Replace(vbLf, String.Empty).Replace(Chr(26), String.Empty).Replace("""", String.Empty)
 
@@ -5378,7 +5378,7 @@ L6:
     ''' <param name="I1">Dividend</param>
     ''' <param name="I2">Divisor</param>
     ''' <returns>Quotient rounded up to the next integer where necessary</returns>
-    Private Function sub_Divider(ByVal I1 As Integer, ByVal I2 As Integer) As Integer
+    Private Function fDivider(ByVal I1 As Integer, ByVal I2 As Integer) As Integer
 
         Dim TmpDivider As Integer
 
@@ -5607,7 +5607,7 @@ L6:
 
         Call RecvCmd(StringTable.At(1635103066))
 
-        DIALCMD = StringTable.At(1635103287) & sub_StripControl(PhoneNo) & StringTable.At(1635103290)
+        DIALCMD = StringTable.At(1635103287) & fStripControl(PhoneNo) & StringTable.At(1635103290)
 
         If (mvarLog = True) Then
 
