@@ -5455,39 +5455,37 @@ L6:
     ''' </summary>
     Public Function DetectModem(ByVal COMPort As String, ByVal Timeout As Integer) As String
 
-        Dim mth_GDPReady, xx, yy As String
+        Dim strReply, strModel, strModelReply As String
 
         Dim Start, EndModem, StartResult As Integer
 
-        Dim Pl As Long
 
-        Dim strETS As String
+        Dim modemString As String
 
-        strETS = CStr(mBaudRate) & StringTable.At(1635105936) & mvarParity & StringTable.At(1635105936) & CStr(mvarDataBits) & StringTable.At(1635105936) & mvarStopBits
+        modemString = CStr(mBaudRate) & StringTable.At(1635105936) & mvarParity & StringTable.At(1635105936) & CStr(mvarDataBits) & StringTable.At(1635105936) & mvarStopBits
 
         Select Case mvarFlowControl
 
             Case 0
 
-                strETS = strETS & StringTable.At(1635106157)
+                modemString = modemString & StringTable.At(1635106157)
 
             Case 1
 
-                strETS = strETS & StringTable.At(1635106454)
+                modemString = modemString & StringTable.At(1635106454)
 
             Case 2
 
-                strETS = strETS & StringTable.At(1635106463)
+                modemString = modemString & StringTable.At(1635106463)
 
         End Select
 
         Thread.Sleep(1000)
 
-        If myCom.Open(COMPort, strETS) = True Then
+        If myCom.Open(COMPort, modemString) = True Then
 
-            mth_GDPReady = Nothing
+            strReply = Nothing
 
-            Pl = Timeout
 
             Thread.Sleep(100)
 
@@ -5501,16 +5499,16 @@ L6:
 
                     Thread.Sleep(5)
 
-                    mth_GDPReady = mth_GDPReady & myCom.ReadString()
+                    strReply = strReply & myCom.ReadString()
 
-                Loop Until mth_GDPReady.IndexOf(StringTable.At(1635106200)) >= 0 Or mth_GDPReady.IndexOf(StringTable.At(1635106484)) >= 0 Or _
-                     Environment.TickCount - Start > Pl
+                Loop Until strReply.IndexOf(StringTable.At(1635106200)) >= 0 Or strReply.IndexOf(StringTable.At(1635106484)) >= 0 Or _
+                     Environment.TickCount - Start > Timeout
 
-                If InStr(mth_GDPReady, StringTable.At(1635106200)) > 0 Then
+                If InStr(strReply, StringTable.At(1635106200)) > 0 Then
 
-                    xx = String.Empty
+                    strModel = String.Empty
 
-                    mth_GDPReady = String.Empty
+                    strReply = String.Empty
 
                     If myCom.Send(StringTable.At(1635103465)) = Len(StringTable.At(1635103465)) Then
 
@@ -5522,36 +5520,36 @@ L6:
 
                             Thread.Sleep(5)
 
-                            mth_GDPReady = mth_GDPReady & myCom.ReadString()
+                            strReply = strReply & myCom.ReadString()
 
-                        Loop Until mth_GDPReady.IndexOf(StringTable.At(1635106200)) >= 0 Or mth_GDPReady.IndexOf(StringTable.At(1635106484)) >= 0 Or _
-                             Environment.TickCount - Start > Pl
+                        Loop Until strReply.IndexOf(StringTable.At(1635106200)) >= 0 Or strReply.IndexOf(StringTable.At(1635106484)) >= 0 Or _
+                             Environment.TickCount - Start > Timeout
 
-                        If mth_GDPReady.IndexOf(StringTable.At(1635106200)) >= 0 Then
+                        If strReply.IndexOf(StringTable.At(1635106200)) >= 0 Then
 
-                            yy = mth_GDPReady
+                            strModelReply = strReply
 
-                            If Not yy = Nothing Then
+                            If Not strModelReply = Nothing Then
 
-                                yy = Replace(yy, StringTable.At(1635103263), String.Empty, Compare:=CompareMethod.Binary)
+                                strModelReply = Replace(strModelReply, StringTable.At(1635103263), String.Empty, Compare:=CompareMethod.Binary)
 
-                                yy = Replace(yy, StringTable.At(1635106069), StringTable.At(1635106220), Compare:=CompareMethod.Binary)
+                                strModelReply = Replace(strModelReply, StringTable.At(1635106069), StringTable.At(1635106220), Compare:=CompareMethod.Binary)
 
-                                StartResult = InStr(yy, Environment.NewLine, CompareMethod.Binary) + 2
+                                StartResult = InStr(strModelReply, Environment.NewLine, CompareMethod.Binary) + 2
 
-                                EndModem = InStr(StartResult, yy, Environment.NewLine & StringTable.At(1635106200))
+                                EndModem = InStr(StartResult, strModelReply, Environment.NewLine & StringTable.At(1635106200))
 
                                 If EndModem > StartResult Then
 
-                                    xx = Mid(yy, StartResult, EndModem - StartResult - 2)
+                                    strModel = Mid(strModelReply, StartResult, EndModem - StartResult - 2)
 
                                 End If
 
-                                mth_GDPReady = COMPort & StringTable.At(1635103246) & xx
+                                strReply = COMPort & StringTable.At(1635103246) & strModel
 
                                 myCom.Close()
 
-                                Return mth_GDPReady
+                                Return strReply
 
                             End If
 
@@ -5579,27 +5577,27 @@ L6:
 
         Dim RecvAnswer As String
 
-        Dim tmpReadCmdString As String = String.Empty
+        Dim strBuffer As String = String.Empty
 
-        Dim DIALCMD As String = String.Empty
+        Dim strCommand As String = String.Empty
 
-        Dim DIALCMDError As Boolean = False
+        Dim blnResult As Boolean = False
 
         Dim intT As Integer
 
         RecvAnswer = String.Empty
 
-        tmpReadCmdString = String.Empty
+        strBuffer = String.Empty
 
-        DIALCMD = String.Empty
+        strCommand = String.Empty
 
-        DIALCMDError = False
+        blnResult = False
 
         sub_ClearError()
 
         If Not OpenCOMPort() Then
 
-            DialCall = DIALCMDError
+            DialCall = blnResult
 
             Exit Function
 
@@ -5607,21 +5605,21 @@ L6:
 
         Call RecvCmd(StringTable.At(1635103066))
 
-        DIALCMD = StringTable.At(1635103287) & fStripControl(PhoneNo) & StringTable.At(1635103290)
+        strCommand = StringTable.At(1635103287) & fStripControl(PhoneNo) & StringTable.At(1635103290)
 
         If (mvarLog = True) Then
 
-            mLogEntry = StringTable.At(1635106508) & Environment.NewLine & DIALCMD
+            mLogEntry = StringTable.At(1635106508) & Environment.NewLine & strCommand
 
             Call sub_WriteLogEntry()
 
         End If
 
-        If Not myCom.Send(DIALCMD) = DIALCMD.Length Then
+        If Not myCom.Send(strCommand) = strCommand.Length Then
 
             sub_SetError(3)
 
-            DialCall = DIALCMDError
+            DialCall = blnResult
 
             Exit Function
 
@@ -5637,7 +5635,7 @@ L6:
 
                 sub_SetError(1)
 
-                DialCall = DIALCMDError
+                DialCall = blnResult
 
                 Exit Function
 
@@ -5651,31 +5649,31 @@ L6:
 
                 intT = Environment.TickCount
 
-                tmpReadCmdString = tmpReadCmdString & RecvAnswer
+                strBuffer = strBuffer & RecvAnswer
 
             End If
 
-        Loop Until tmpReadCmdString.IndexOf(StringTable.At(1635106200)) >= 0 Or RecvAnswer.IndexOf(StringTable.At(1635106484)) >= 0
+        Loop Until strBuffer.IndexOf(StringTable.At(1635106200)) >= 0 Or RecvAnswer.IndexOf(StringTable.At(1635106484)) >= 0
 
         If mvarLog = True Then
 
-            mLogEntry = StringTable.At(1635106545) & tmpReadCmdString
+            mLogEntry = StringTable.At(1635106545) & strBuffer
 
             Call sub_WriteLogEntry()
 
         End If
 
-        If tmpReadCmdString.IndexOf(StringTable.At(1635106200)) >= 0 Then
+        If strBuffer.IndexOf(StringTable.At(1635106200)) >= 0 Then
 
-            DIALCMDError = True
+            blnResult = True
 
         Else
 
-            DIALCMDError = False
+            blnResult = False
 
         End If
 
-        DialCall = DIALCMDError
+        DialCall = blnResult
 
     End Function
 
