@@ -3271,11 +3271,7 @@ L0:
     ''' </summary>
     Private Function fByteToHex(ByVal intValue As Integer) As String
 
-        Dim sHex As String
-
-        sHex = Right(StringTable.At(1635104492) & intValue.ToString(StringTable.At(1635104366)), 2)
-
-        fByteToHex = sHex
+        Return Right(StringTable.At(1635104492) & intValue.ToString(StringTable.At(1635104366)), 2)
 
     End Function
 
@@ -3286,29 +3282,29 @@ L0:
     ''' </summary>
     Private Function fEncodeReverseOctetString(ByVal strValue As String) As String
 
-        Dim l As String
+        Dim strDigits As String
 
-        Dim Ac As StringBuilder
+        Dim sbResult As StringBuilder
 
-        l = strValue
+        strDigits = strValue
 
-        Ac = New StringBuilder
+        sbResult = New StringBuilder
 
         Dim i As Integer
 
         If Not strValue.Length Mod 2 = 0 Then
 
-            l = l & StringTable.At(1635104662)
+            strDigits = strDigits & StringTable.At(1635104662)
 
         End If
 
-        For i = 1 To l.Length Step 2
+        For i = 1 To strDigits.Length Step 2
 
-            Ac.Append(Mid(l, i + 1, 1) & Mid(l, i, 1))
+            sbResult.Append(Mid(strDigits, i + 1, 1) & Mid(strDigits, i, 1))
 
         Next
 
-        fEncodeReverseOctetString = Ac.ToString()
+        fEncodeReverseOctetString = sbResult.ToString()
 
     End Function
 
@@ -3322,13 +3318,13 @@ L0:
 
         Dim intChar As Integer
 
-        Dim ASCIIBufferActual As StringBuilder
+        Dim sbHex As StringBuilder
 
-        Dim Loc_BDATA As String = String.Empty
+        Dim strBits As String = String.Empty
 
-        ASCIIBufferActual = New StringBuilder
+        sbHex = New StringBuilder
 
-        Dim ASCIIBufferDefault As New StringBuilder
+        Dim sbSeptet As New StringBuilder
 
         Dim i As Integer
 
@@ -3336,34 +3332,34 @@ L0:
 
             intChar = fGSMEncode(Mid(strText, i, 1))
 
-            ASCIIBufferDefault = New StringBuilder(DecToBin(intChar))
+            sbSeptet = New StringBuilder(DecToBin(intChar))
 
             ' With blnFill a zero bit is placed below the first character, shifting every septet
             ' up one bit to leave room for the fill bit after a part's header. Example: 152
             ' characters then take 1 + 1064 = 1065 bits, which is 134 octets.
             If blnFill And i = 1 Then
 
-                ASCIIBufferDefault.Append("0"c)
+                sbSeptet.Append("0"c)
 
             End If
 
-            Loc_BDATA = ASCIIBufferDefault.ToString & Loc_BDATA
+            strBits = sbSeptet.ToString & strBits
 
         Next
 
         ' The test is strictly greater than 8, so the last slice of 1 to 8 bits always goes
         ' through fBinaryToHex below.
-        Do While Loc_BDATA.Length > 8
+        Do While strBits.Length > 8
 
-            ASCIIBufferActual.Append(fBinaryToHex(Right(Loc_BDATA, 8)))
+            sbHex.Append(fBinaryToHex(Right(strBits, 8)))
 
-            Loc_BDATA = Mid(Loc_BDATA, 1, Loc_BDATA.Length - 8)
+            strBits = Mid(strBits, 1, strBits.Length - 8)
 
         Loop
 
-        ASCIIBufferActual.Append(fBinaryToHex(Loc_BDATA))
+        sbHex.Append(fBinaryToHex(strBits))
 
-        fMsgSegment = ASCIIBufferActual.ToString
+        fMsgSegment = sbHex.ToString
 
     End Function
 
@@ -3372,19 +3368,19 @@ L0:
     ''' high bits, so extension characters must already be split into escape plus base character
     ''' when they reach here.
     ''' </summary>
-    Private Function DecToBin(ByVal Loc_ASCII As Integer) As String
+    Private Function DecToBin(ByVal intValue As Integer) As String
 
-        Dim HoldBindata As String = String.Empty
+        Dim strBits As String = String.Empty
 
-        While Loc_ASCII > 0
+        While intValue > 0
 
-            HoldBindata = CStr(Loc_ASCII Mod 2).Trim() & HoldBindata
+            strBits = CStr(intValue Mod 2).Trim() & strBits
 
-            Loc_ASCII = Loc_ASCII \ 2
+            intValue = intValue \ 2
 
         End While
 
-        DecToBin = Right(StringTable.At(1635104670) & HoldBindata, 7)
+        DecToBin = Right(StringTable.At(1635104670) & strBits, 7)
 
     End Function
 
@@ -3395,7 +3391,7 @@ L0:
     ''' </summary>
     Private Function fBinaryToHex(ByVal strBinary As String) As String
 
-        Dim decLoc_value As Integer
+        Dim intValue As Integer
 
         Dim tmpHex As String = String.Empty
 
@@ -3405,11 +3401,11 @@ L0:
 
         For i = 1 To strBinary.Length
 
-            decLoc_value = CInt(decLoc_value + CInt(Mid(strBinary, strBinary.Length - i + 1, 1)) * 2 ^ (i - 1))
+            intValue = CInt(intValue + CInt(Mid(strBinary, strBinary.Length - i + 1, 1)) * 2 ^ (i - 1))
 
         Next
 
-        tmpHex = decLoc_value.ToString(StringTable.At(1635104366))
+        tmpHex = intValue.ToString(StringTable.At(1635104366))
 
         If tmpHex.Length Mod 2 = 1 Then
 
@@ -3430,249 +3426,249 @@ L0:
 
     End Function
 
-    Private Function fGSMEncode(ByVal Loc_char As String) As Integer
+    Private Function fGSMEncode(ByVal strChar As String) As Integer
 
-        Dim rturnChar As Integer
+        Dim intGSMCode As Integer
 
-        Dim intCode As Integer = AscW(Loc_char)
+        Dim intCode As Integer = AscW(strChar)
 
         Select Case intCode
 
             Case 37 To 63, 65 To 90, 32 To 35
 
-                rturnChar = intCode
+                intGSMCode = intCode
 
             Case 97 To 122
 
-                rturnChar = intCode
+                intGSMCode = intCode
 
             Case 64
 
-                rturnChar = 0
+                intGSMCode = 0
 
             Case 163
 
-                rturnChar = 1
+                intGSMCode = 1
 
             Case 36
 
-                rturnChar = 2
+                intGSMCode = 2
 
             Case 165
 
-                rturnChar = 3
+                intGSMCode = 3
 
             Case 232
 
-                rturnChar = 4
+                intGSMCode = 4
 
             Case 233
 
-                rturnChar = 5
+                intGSMCode = 5
 
             Case 249
 
-                rturnChar = 6
+                intGSMCode = 6
 
             Case 236
 
-                rturnChar = 7
+                intGSMCode = 7
 
             Case 242
 
-                rturnChar = 8
+                intGSMCode = 8
 
             Case 199
 
-                rturnChar = 9
+                intGSMCode = 9
 
             Case 10
 
-                rturnChar = 10
+                intGSMCode = 10
 
             Case 216
 
-                rturnChar = 11
+                intGSMCode = 11
 
             Case 248
 
-                rturnChar = 12
+                intGSMCode = 12
 
             Case 13
 
-                rturnChar = 13
+                intGSMCode = 13
 
             Case 197
 
-                rturnChar = 14
+                intGSMCode = 14
 
             Case 229
 
-                rturnChar = 15
+                intGSMCode = 15
 
             Case 916
 
-                rturnChar = 16
+                intGSMCode = 16
 
             Case 95
 
-                rturnChar = 17
+                intGSMCode = 17
 
             Case 934
 
-                rturnChar = 18
+                intGSMCode = 18
 
             Case 915
 
-                rturnChar = 19
+                intGSMCode = 19
 
             Case 923
 
-                rturnChar = 20
+                intGSMCode = 20
 
             Case 937
 
-                rturnChar = 21
+                intGSMCode = 21
 
             Case 928
 
-                rturnChar = 22
+                intGSMCode = 22
 
             Case 936
 
-                rturnChar = 23
+                intGSMCode = 23
 
             Case 931
 
-                rturnChar = 24
+                intGSMCode = 24
 
             Case 920
 
-                rturnChar = 25
+                intGSMCode = 25
 
             Case 926
 
-                rturnChar = 26
+                intGSMCode = 26
 
             Case 255
 
-                rturnChar = 27
+                intGSMCode = 27
 
             Case 12
 
-                rturnChar = 2710
+                intGSMCode = 2710
 
             Case 94
 
-                rturnChar = 2720
+                intGSMCode = 2720
 
             Case 123
 
-                rturnChar = 2740
+                intGSMCode = 2740
 
             Case 125
 
-                rturnChar = 2741
+                intGSMCode = 2741
 
             Case 92
 
-                rturnChar = 2747
+                intGSMCode = 2747
 
             Case 91
 
-                rturnChar = 2760
+                intGSMCode = 2760
 
             Case 126
 
-                rturnChar = 2761
+                intGSMCode = 2761
 
             Case 93
 
-                rturnChar = 2762
+                intGSMCode = 2762
 
             Case 124
 
-                rturnChar = 2764
+                intGSMCode = 2764
 
             Case 8364
 
-                rturnChar = 27101
+                intGSMCode = 27101
 
             Case 161
 
-                rturnChar = 64
+                intGSMCode = 64
 
             Case 198
 
-                rturnChar = 28
+                intGSMCode = 28
 
             Case 230
 
-                rturnChar = 29
+                intGSMCode = 29
 
             Case 223
 
-                rturnChar = 30
+                intGSMCode = 30
 
             Case 201
 
-                rturnChar = 31
+                intGSMCode = 31
 
             Case 164
 
-                rturnChar = 36
+                intGSMCode = 36
 
             Case 196
 
-                rturnChar = 91
+                intGSMCode = 91
 
             Case 214
 
-                rturnChar = 92
+                intGSMCode = 92
 
             Case 209
 
-                rturnChar = 93
+                intGSMCode = 93
 
             Case 220
 
-                rturnChar = 94
+                intGSMCode = 94
 
             Case 167
 
-                rturnChar = 95
+                intGSMCode = 95
 
             Case 191
 
-                rturnChar = 96
+                intGSMCode = 96
 
             Case 228
 
-                rturnChar = 123
+                intGSMCode = 123
 
             Case 246
 
-                rturnChar = 124
+                intGSMCode = 124
 
             Case 241
 
-                rturnChar = 125
+                intGSMCode = 125
 
             Case 252
 
-                rturnChar = 126
+                intGSMCode = 126
 
             Case 224
 
-                rturnChar = 127
+                intGSMCode = 127
 
             Case Else
 
-                rturnChar = intCode
+                intGSMCode = intCode
 
         End Select
 
-        fGSMEncode = rturnChar
+        fGSMEncode = intGSMCode
 
     End Function
 
@@ -3982,8 +3978,6 @@ L0:
 
     Private Function fDecodeReverseOctetString(ByVal strValue As String) As String
 
-        Dim l As String = strValue
-
         Dim strResult As String = String.Empty
 
         Dim i As Integer
@@ -3994,9 +3988,9 @@ L0:
 
         End If
 
-        For i = 1 To l.Length Step 2
+        For i = 1 To strValue.Length Step 2
 
-            strResult = strResult & Mid(l, i + 1, 1) & Mid(l, i, 1)
+            strResult = strResult & Mid(strValue, i + 1, 1) & Mid(strValue, i, 1)
 
         Next
 
@@ -5375,22 +5369,22 @@ L6:
     ''' <summary>
     ''' Divides an integer value by another integer value and returns an integer value
     ''' </summary>
-    ''' <param name="I1">Dividend</param>
-    ''' <param name="I2">Divisor</param>
+    ''' <param name="intDividend">Dividend</param>
+    ''' <param name="intDivisor">Divisor</param>
     ''' <returns>Quotient rounded up to the next integer where necessary</returns>
-    Private Function fDivider(ByVal I1 As Integer, ByVal I2 As Integer) As Integer
+    Private Function fDivider(ByVal intDividend As Integer, ByVal intDivisor As Integer) As Integer
 
-        Dim TmpDivider As Integer
+        Dim intQuotient As Integer
 
-        TmpDivider = I1 \ I2
+        intQuotient = intDividend \ intDivisor
 
-        If Not I1 Mod I2 = 0 Then
+        If Not intDividend Mod intDivisor = 0 Then
 
-            TmpDivider = TmpDivider + 1
+            intQuotient = intQuotient + 1
 
         End If
 
-        Return TmpDivider
+        Return intQuotient
 
     End Function
 
