@@ -305,24 +305,24 @@ Partial Public Class GSMSMS
 
             Dim intVal As Integer = CInt(Left(value, mvarValidityPeriod.Length - 1))
 
-            Dim intType As String = Right(mvarValidityPeriod, 1).ToUpper
+            Dim strUnit As String = Right(mvarValidityPeriod, 1).ToUpper
 
-            If intType = StringTable.At(1635105968) Then
+            If strUnit = StringTable.At(1635105968) Then
 
                 intResult = CInt(720 / intVal - 1)
 
-            ElseIf intType = StringTable.At(1635105855) Then
+            ElseIf strUnit = StringTable.At(1635105855) Then
 
                 intResult = intVal - 12 + 1 + 143
 
-            ElseIf intType = StringTable.At(1635105831) Then
+            ElseIf strUnit = StringTable.At(1635105831) Then
 
                 ' In the relative validity-period coding, 168 to 196 count days as value − 166 and
                 ' 197 to 255 count weeks as value − 192. Example: 2 here gives 168, and 5 in the
                 ' next branch gives 197.
                 intResult = intVal + 166
 
-            ElseIf intType = StringTable.At(1635105839) Then
+            ElseIf strUnit = StringTable.At(1635105839) Then
 
                 intResult = intVal + 192
 
@@ -1392,7 +1392,6 @@ Partial Public Class GSMSMS
 
         Dim intTt As Integer
 
-        Dim openCOMError As Boolean = False
 
         Dim modemString As String = String.Empty
 
@@ -1431,7 +1430,7 @@ Partial Public Class GSMSMS
 
                 sub_SetError(2)
 
-                OpenCOMPort = openCOMError
+                OpenCOMPort = False
 
                 Exit Function
 
@@ -1457,7 +1456,7 @@ CheckModemReady:
 
                 myCom.Close()
 
-                OpenCOMPort = openCOMError
+                OpenCOMPort = False
 
                 Exit Function
 
@@ -1487,7 +1486,7 @@ CheckModemReady:
 
                             myCom.Close()
 
-                            OpenCOMPort = openCOMError
+                            OpenCOMPort = False
 
                             Exit Function
 
@@ -1515,7 +1514,7 @@ CheckModemReady:
 
                 myCom.Close()
 
-                OpenCOMPort = openCOMError
+                OpenCOMPort = False
 
                 Exit Function
 
@@ -1548,7 +1547,7 @@ CheckModemReady:
     ''' <returns>Returns True if the operation is successful otherwise returns False</returns>
     Public Function CloseCOMPort() As Boolean
 
-        Dim openCOMError As Boolean = False
+        Dim blnResult As Boolean = False
 
         ' Returns True only when an open port was closed. mSMSCSet is reset so the next send
         ' repeats the setup command.
@@ -1558,7 +1557,7 @@ CheckModemReady:
 
                 mvarPortOpen = False
 
-                openCOMError = True
+                blnResult = True
 
                 mSMSCSet = False
 
@@ -1573,7 +1572,7 @@ CheckModemReady:
 
         End If
 
-        CloseCOMPort = openCOMError
+        CloseCOMPort = blnResult
 
     End Function
 
@@ -2971,7 +2970,7 @@ Optional ByVal blnConcat As Boolean = False)
 
         ' Any runtime error jumps to the end without raising, and mPDUCommands keeps what it held
         ' before.
-        On Error GoTo L0
+        On Error GoTo Failed
 
         Dim strDCS, strPDUType, strMR As String
 
@@ -3262,7 +3261,7 @@ Optional ByVal blnConcat As Boolean = False)
 
         Exit Sub
 
-L0:
+Failed:
 
     End Sub
 
@@ -3694,7 +3693,7 @@ L0:
 
         mth_HasUDH = False
 
-        Dim HoldNumber, strDCS, strPhone, strPhoneLen, strPhoneType As String
+        Dim strTimeStamp, strDCS, strPhone, strPhoneLen, strPhoneType As String
 
         Dim Position As Integer = 1
 
@@ -3704,7 +3703,7 @@ L0:
 
         Position = Position + 2
 
-        Dim HoldServiceAddress, HoldAddressType, TourString, mbDeliverStr As String
+        Dim HoldServiceAddress, HoldAddressType, strUserData, strText As String
 
         Dim tmp_str() As String
 
@@ -3795,41 +3794,41 @@ L0:
         ' The time stamp is seven octets of swapped digits. After un-swapping, the first six pairs
         ' are year, month, day, hour, minute and second, and they are rebuilt below as day, month,
         ' year and then the time. The seventh pair is not used.
-        HoldNumber = Mid(strPDU, Position, 14)
+        strTimeStamp = Mid(strPDU, Position, 14)
 
         ' Swapping nibble pairs is its own inverse, so the encoder also un-swaps. 14 characters
         ' are even, so no filler is added.
-        HoldNumber = fEncodeReverseOctetString(HoldNumber)
+        strTimeStamp = fEncodeReverseOctetString(strTimeStamp)
 
         ReDim tmp_str(10)
 
-        tmp_str(0) = Mid(HoldNumber, 5, 2)
+        tmp_str(0) = Mid(strTimeStamp, 5, 2)
 
         tmp_str(1) = StringTable.At(1635104703)
 
-        tmp_str(2) = Mid(HoldNumber, 3, 2)
+        tmp_str(2) = Mid(strTimeStamp, 3, 2)
 
         tmp_str(3) = StringTable.At(1635104703)
 
-        tmp_str(4) = Left(HoldNumber, 2)
+        tmp_str(4) = Left(strTimeStamp, 2)
 
         tmp_str(5) = StringTable.At(1635106220)
 
-        tmp_str(6) = Mid(HoldNumber, 7, 2)
+        tmp_str(6) = Mid(strTimeStamp, 7, 2)
 
         tmp_str(7) = StringTable.At(1635104679)
 
-        tmp_str(8) = Mid(HoldNumber, 9, 2)
+        tmp_str(8) = Mid(strTimeStamp, 9, 2)
 
         tmp_str(9) = StringTable.At(1635104679)
 
-        tmp_str(10) = Mid(HoldNumber, 11, 2)
+        tmp_str(10) = Mid(strTimeStamp, 11, 2)
 
-        HoldNumber = String.Concat(tmp_str)
+        strTimeStamp = String.Concat(tmp_str)
 
         Position = Position + 14
 
-        mth_Time = HoldNumber
+        mth_Time = strTimeStamp
 
         ' Skips the user-data length octet.
         Position = Position + 2
@@ -3854,9 +3853,9 @@ L0:
 
         End If
 
-        TourString = Mid(strPDU, Position)
+        strUserData = Mid(strPDU, Position)
 
-        mbDeliverStr = String.Empty
+        strText = String.Empty
 
         ' Bits 3 and 2 of the data coding scheme pick the decoder. A value that matches none of
         ' them leaves the message empty.
@@ -3866,19 +3865,19 @@ L0:
 
             Case StringTable.At(1635104492)
 
-                mbDeliverStr = fDecode7Bit(TourString)
+                strText = fDecode7Bit(strUserData)
 
             Case StringTable.At(1635104749)
 
-                mbDeliverStr = fDecode8Bit(TourString)
+                strText = fDecode8Bit(strUserData)
 
             Case StringTable.At(1635104291)
 
-                mbDeliverStr = fDecode16Bit(TourString)
+                strText = fDecode16Bit(strUserData)
 
         End Select
 
-        mth_Message = mbDeliverStr
+        mth_Message = strText
 
     End Sub
 
@@ -4624,19 +4623,19 @@ L0:
 
         Dim intLast As Integer
 
-        Dim strPartNo() As Integer
+        Dim intPartNo() As Integer
 
         Dim InboxMemoryParts() As String
 
-        Dim tmpByteArray As StringBuilder
+        Dim sbMessage As StringBuilder
 
-        Dim tmpByte As StringBuilder
+        Dim sbIndexes As StringBuilder
 
-        Dim tmpString As String = String.Empty
+        Dim strKey As String = String.Empty
 
-        tmpByteArray = New StringBuilder
+        sbMessage = New StringBuilder
 
-        tmpByte = New StringBuilder
+        sbIndexes = New StringBuilder
 
         k = strInboxPDU.GetUpperBound(0)
 
@@ -4646,17 +4645,17 @@ L0:
 
         Dim strTmp As String = String.Empty
 
-        Dim i, strPartTotal, m, n, p, q As Integer
+        Dim i, intPartTotal, m, n, p, q As Integer
 
         Do While intI <= k
 
             If Mid(fHexToBin(strInboxPDUType(intI)), 2, 1) = StringTable.At(1635105960) Then
 
-                tmpString = String.Empty
+                strKey = String.Empty
 
-                tmpByte = New StringBuilder(String.Empty)
+                sbIndexes = New StringBuilder(String.Empty)
 
-                tmpByteArray = New StringBuilder(String.Empty)
+                sbMessage = New StringBuilder(String.Empty)
 
                 InboxMemoryParts = New String(0) {}
 
@@ -4664,29 +4663,29 @@ L0:
 
                 ' The key is the stored header without its last two hex digits, so every part of
                 ' the same message contains it. Filter matches by substring and ignores case.
-                tmpString = Left(strInboxMemoryParts(intI), i - 3)
+                strKey = Left(strInboxMemoryParts(intI), i - 3)
 
-                InboxMemoryParts = Filter(strInboxMemoryParts, tmpString, True, CompareMethod.Text)
+                InboxMemoryParts = Filter(strInboxMemoryParts, strKey, True, CompareMethod.Text)
 
                 strPart = New String(0) {}
 
-                strPartNo = New Integer(0) {}
+                intPartNo = New Integer(0) {}
 
-                strPartTotal = CInt(Val(Mid(strInboxMemoryParts(intI), i - 4, 2)))
+                intPartTotal = CInt(Val(Mid(strInboxMemoryParts(intI), i - 4, 2)))
 
-                strPartNo(0) = CInt(Val(Mid(strInboxMemoryParts(intI), i - 2, 2)))
+                intPartNo(0) = CInt(Val(Mid(strInboxMemoryParts(intI), i - 2, 2)))
 
                 strPart(0) = strInboxMessage(intI)
 
-                tmpByte = New StringBuilder(strInboxIndex(intI))
+                sbIndexes = New StringBuilder(strInboxIndex(intI))
 
                 ' Starts at 1 because the first match is this entry itself; any earlier entry with
                 ' the same key would already have absorbed it.
                 For m = 1 To InboxMemoryParts.GetUpperBound(0)
 
-                    intLast = strPartNo.GetUpperBound(0) + 1
+                    intLast = intPartNo.GetUpperBound(0) + 1
 
-                    ReDim Preserve strPartNo(intLast)
+                    ReDim Preserve intPartNo(intLast)
 
                     ReDim Preserve strPart(intLast)
 
@@ -4695,11 +4694,11 @@ L0:
 
                     i = InStr(strInboxMemoryParts(j), StringTable.At(1635105936))
 
-                    strPartNo(intLast) = CInt(Val(Mid(strInboxMemoryParts(j), i - 2, 2)))
+                    intPartNo(intLast) = CInt(Val(Mid(strInboxMemoryParts(j), i - 2, 2)))
 
                     strPart(intLast) = strInboxMessage(j)
 
-                    tmpByte.Append(StringTable.At(1635105936) & strInboxIndex(j))
+                    sbIndexes.Append(StringTable.At(1635105936) & strInboxIndex(j))
 
                     sub_StrDelete(j)
 
@@ -4719,7 +4718,7 @@ L0:
 
                 Next
 
-                intLast = strPartNo.GetUpperBound(0)
+                intLast = intPartNo.GetUpperBound(0)
 
                 ' Sorts the parts by part number so the text joins in order, whatever order the
                 ' modem listed them.
@@ -4727,13 +4726,13 @@ L0:
 
                     For q = p + 1 To intLast
 
-                        If strPartNo(q) < strPartNo(p) Then
+                        If intPartNo(q) < intPartNo(p) Then
 
-                            intTmp = strPartNo(q)
+                            intTmp = intPartNo(q)
 
-                            strPartNo(q) = strPartNo(p)
+                            intPartNo(q) = intPartNo(p)
 
-                            strPartNo(p) = intTmp
+                            intPartNo(p) = intTmp
 
                             strTmp = strPart(q)
 
@@ -4749,19 +4748,19 @@ L0:
 
                 For p = 0 To intLast
 
-                    tmpByteArray.Append(strPart(p))
+                    sbMessage.Append(strPart(p))
 
                 Next
 
-                strInboxMessage(intI) = tmpByteArray.ToString()
+                strInboxMessage(intI) = sbMessage.ToString()
 
                 ' The modem indexes of all parts are kept, joined with the separator, so
                 ' InboxDelete removes every part.
-                strInboxIndex(intI) = tmpByte.ToString()
+                strInboxIndex(intI) = sbIndexes.ToString()
 
                 ' The part description is cleared only when every part was found. An incomplete
                 ' message keeps its description.
-                If strPartTotal = InboxMemoryParts.GetUpperBound(0) + 1 Then
+                If intPartTotal = InboxMemoryParts.GetUpperBound(0) + 1 Then
 
                     strInboxPart(intI) = String.Empty
 
@@ -4794,7 +4793,7 @@ L0:
 
             ' The slot number after the last separator is replaced with the entry's new position,
             ' which sub_ReadInboxJoin relies on.
-            intPos = CInt(IIf(strInboxMemoryParts(i + 1) = String.Empty And False, 0, strInboxMemoryParts(i + 1).LastIndexOf(StringTable.At(1635105936)) + 1))
+            intPos = strInboxMemoryParts(i + 1).LastIndexOf(StringTable.At(1635105936)) + 1
 
             strInboxMemoryParts(i) = Left(strInboxMemoryParts(i + 1), intPos) & CStr(i)
 
@@ -4821,7 +4820,7 @@ L0:
         Dim intIdPos As Integer
 
         ' Any runtime error ends the build with False, and WapPushCommand keeps its earlier value.
-        On Error GoTo L6
+        On Error GoTo Failed
 
         Dim strCreated, strDCS, strURLPrefix, strURLSuffix, strExpiry, strPDUType As String
 
@@ -5192,7 +5191,7 @@ L0:
 
         Return True
 
-L6:
+Failed:
 
     End Function
 
