@@ -1352,7 +1352,7 @@ namespace BrivoDex
 
 		private void cboFlowControl_SelectedIndexChanged(object sender, System.EventArgs e)
 		{
-			objSMS.FlowControl = Convert.ToInt16(cboFlowControl.SelectedIndex);
+			objSMS.FlowControl = cboFlowControl.SelectedIndex;
 		}
 
 		private void btnRefreshSettings_Click(System.Object sender, System.EventArgs e)
@@ -1416,7 +1416,7 @@ namespace BrivoDex
 			{
 				//Wap Push Message
 				objSMS.WapPushCreatedOn = chkCreatedOn.Checked;
-				objSMS.WapPushAction = Convert.ToInt16(cboAction.SelectedIndex);
+				objSMS.WapPushAction = cboAction.SelectedIndex;
 				if (chkExpiryTime.Checked == true)
 				{
 					// Same number-plus-initial form for the expiry. For example, "1" with "Hour"
@@ -1473,7 +1473,7 @@ namespace BrivoDex
 			string ofdFileName;
 			string outString = "";
 			byte[] arrData;
-			bool bArrangedInA2B1C2Format = false;
+			bool bHasByteOrderMark = false;
 			System.IO.BinaryReader reader;
 			System.Text.UnicodeEncoding encode;
 			if (OpenFileDialog1.FileName == "")
@@ -1493,10 +1493,10 @@ namespace BrivoDex
 				// UnicodeEncoding decodes by default.
 				if (arrData[0] == 0xFF && arrData[1] == 0xFE)
 				{
-					bArrangedInA2B1C2Format = true;
+					bHasByteOrderMark = true;
 				}
 			}
-			if (bArrangedInA2B1C2Format == true)
+			if (bHasByteOrderMark == true)
 			{
 				encode = new System.Text.UnicodeEncoding();
 				// GetString keeps the mark as the first character, so Substring(1) removes it.
