@@ -1116,6 +1116,24 @@ namespace BrivoDex
 		/// </summary>
 		public static fenriLin.GSMSMS objSMS;
 
+		/// <summary>
+		/// Reads a polling interval given in whole seconds, for the timers of the Read SMS and Read
+		/// Phone Book dialogs. Text that is not a whole number from 1 up, or too large for a timer,
+		/// shows a message and gives false.
+		/// </summary>
+		internal static bool TryGetTimerInterval(string sSeconds, out int iMilliseconds)
+		{
+			int iSeconds;
+			iMilliseconds = 0;
+			if (!int.TryParse(sSeconds, out iSeconds) || iSeconds < 1 || iSeconds > int.MaxValue / 1000)
+			{
+				MessageBox.Show("Please enter the interval as a whole number of seconds, 1 or more.", "LC SMS CS DEMO", MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+				return false;
+			}
+			iMilliseconds = iSeconds * 1000;
+			return true;
+		}
+
 		private void frmMain_Load(System.Object sender, System.EventArgs e)
 		{
 			//Instantiate a new instance of the COM library object

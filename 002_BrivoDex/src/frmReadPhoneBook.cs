@@ -138,13 +138,12 @@ namespace BrivoDex
                 // Interval is in milliseconds, so "5" seconds becomes 5000. Text that is not a
                 // whole number of seconds from 1 up is rejected and the box is unticked again.
                 int intInterval;
-                if (!int.TryParse(txtInterval.Text, out intInterval) || intInterval < 1 || intInterval > int.MaxValue / 1000)
+                if (!frmMain.TryGetTimerInterval(txtInterval.Text, out intInterval))
                 {
-                    MessageBox.Show("Please enter the interval as a whole number of seconds, 1 or more.", "LC SMS CS DEMO", MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
                     chkPBTimer.Checked = false;
                     return;
                 }
-                tmrReadPB.Interval = intInterval * 1000;
+                tmrReadPB.Interval = intInterval;
                 tmrReadPB.Enabled = true;
             }
             else

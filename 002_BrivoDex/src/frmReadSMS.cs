@@ -180,13 +180,12 @@ namespace BrivoDex
                 // Seconds to milliseconds, e.g. "5" gives 5000. Text that is not a whole number
                 // of seconds from 1 up is rejected and the box is unticked again.
                 int intInterval;
-                if (!int.TryParse(txtInterval.Text, out intInterval) || intInterval < 1 || intInterval > int.MaxValue / 1000)
+                if (!frmMain.TryGetTimerInterval(txtInterval.Text, out intInterval))
                 {
-                    MessageBox.Show("Please enter the interval as a whole number of seconds, 1 or more.", "LC SMS CS DEMO", MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
                     chkInboxTimer.Checked = false;
                     return;
                 }
-                tmrReadInbox.Interval = intInterval * 1000;
+                tmrReadInbox.Interval = intInterval;
                 tmrReadInbox.Enabled = true;
                 mblnTimerEnabled = true;
             }
